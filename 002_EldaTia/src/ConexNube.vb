@@ -407,24 +407,4 @@ Module ConexNube
 
     End Sub
 
-    ''' <summary>
-    ''' Any response counts as online. GetResponse throws on error status codes and network
-    ''' failures, so both return False.
-    ''' </summary>
-    Public Function ConexionInternet() As Boolean
-
-        Dim request As System.Net.WebRequest
-        '"url" es un objeto URI  
-        request = System.Net.WebRequest.Create(New Uri("https://www.google.com/"))
-        Try
-            request.GetResponse().Close()
-            request = Nothing
-            Return True
-        Catch ex As Exception
-            request = Nothing
-            Return False
-        End Try
-
-    End Function
-
 End Module

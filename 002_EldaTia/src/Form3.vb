@@ -54,9 +54,8 @@ Public Class Form3
         row = Conexiones.CurrentRow
 
         If Conexiones.Rows.Count > 0 Then
-            ' Only rows whose App value is "FULLEDITION" can be deleted; any other row does
-            ' nothing.
-            If CStr(row.Cells("App").FormattedValue) = "FULLEDITION" Then
+            ' Only this program's rows (App "ELDATIA") can be deleted; any other row does nothing.
+            If CStr(row.Cells("App").FormattedValue) = "ELDATIA" Then
                 Beep()
                 If MsgBox("Esta Seguro que desea Borrar esta Conexión", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "ALERTA") = MsgBoxResult.Yes Then
                     Conex.BorrarConexion(Conexiones)

@@ -75,7 +75,7 @@ Module Instalacion
                 CambiarVersion()
             End If
             InsertarRegInstal()
-            InsertarRegUserDMX()
+            InsertarRegUserSOLDANEX()
 
             ProgressBar.Value = 55
             Label.Refresh()

@@ -1,0 +1,58 @@
+Imports EldaTia
+
+''' <summary>
+''' Job 4: saved connections, through Form2's fields, Conex and Form3. Needs no database.
+''' </summary>
+Module ProfileTests
+    Sub LlenarForm2(Instancia As String, Empresa As String)
+        Form2.TextBox1.Text = Instancia
+        Form2.TextBox2.Text = "EMPRESA"
+        Form2.TextBox3.Text = "sa"
+        Form2.TextBox4.Text = "Saint.2024"
+        Form2.TextBox5.Text = Empresa
+        Form2.ComboBox1.Text = "Venezuela"
+    End Sub
+
+    Sub TestProfilesSaveListActivateDelete()
+        If IO.File.Exists(Conex.Dir_ConexApp) Then IO.File.Delete(Conex.Dir_ConexApp)
+        Conex.CrearDirectorioConexiones()
+        LlenarForm2("servidor1", "Empresa Uno")
+        Conex.InsertarRegConex()
+        LlenarForm2("servidor2", "Empresa Dos")
+        Conex.InsertarRegConex()
+        Dim Activa = Conex.MostrarConexEstatus1()
+        Same(1, Activa.Rows.Count, "one active profile")
+        Same("servidor2", Activa.Rows(0)("DesIstan"), "the last saved profile is active")
+        Check(Not IO.File.ReadAllText(Conex.Dir_ConexApp).Contains("servidor"), "fields are stored encrypted")
+
+        ' Saving the same connection again updates it instead of adding a row.
+        LlenarForm2("servidor2", "Empresa Dos Renombrada")
+        Conex.InsertarRegConex()
+        Same(2, Conex.MostrarConexionesAPP().Rows.Count, "profiles after saving one again")
+
+        Dim Primera As String = CStr(Conex.MostrarConexiones().Rows(0)("CadConex"))
+        Conex.CambiarStatusConexActual(Primera)
+        Same("servidor1", Conex.MostrarConexEstatus1().Rows(0)("DesIstan"), "activated profile")
+
+        ' Form3 lists the profiles; "Seleccionar" puts the current one into Form2.
+        Form3.Show()
+        Same(2, Form3.Conexiones.Rows.Count, "rows listed by Form3")
+        Form3.Conexiones.CurrentCell = Form3.Conexiones.Rows(1).Cells(0)
+        Form3.Button3.PerformClick()
+        Same("servidor2", Form2.TextBox1.Text, "instance picked into Form2")
+        Same("Empresa Dos Renombrada", Form2.TextBox5.Text, "company picked into Form2")
+
+        ' Deleting asks first; the answer Yes removes the selected profile from the file.
+        Form3.Show()
+        Form3.Conexiones.ClearSelection()
+        Form3.Conexiones.CurrentCell = Form3.Conexiones.Rows(0).Cells(0)
+        Form3.Conexiones.Rows(0).Selected = True
+        Dialogs.Answer = DialogResult.Yes
+        Form3.Button1.PerformClick()
+        Check(Dialogs.Shown("Borrar esta Conexión"), "delete asks first")
+        Dim Quedan = Conex.MostrarConexiones()
+        Same(1, Quedan.Rows.Count, "profiles left after delete")
+        Same("servidor2", Quedan.Rows(0)("DesIstan"), "the other profile stays")
+        Form3.Close()
+    End Sub
+End Module

@@ -22,7 +22,7 @@ Module Dialogs
     Sub [Stop]()
         Ticker.Stop()
         For Each Abierto As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            Abierto.Hide()
+            Abierto.Close()
         Next
     End Sub
 

@@ -29,4 +29,51 @@ Module Erp
     Sub Ejecutar(Sql As String, ParamArray Valores() As Object)
         Tabla(Sql, Valores)
     End Sub
+
+    ''' <summary>
+    ''' The ERP rows every job reads: one SACONF row (V1 side of the report library, mail through
+    ''' the SMTP listener on localhost:2525) and one level.
+    ''' </summary>
+    Sub DatosBase()
+        Ejecutar("DELETE FROM SACONF")
+        Ejecutar("INSERT INTO SACONF (CodSucu,IdVersion,NroSerial,KeySerial,MesCurso,Direc1,Direc2,Telef,Email,SmtpServer,SmtpPort,SmtpUser,SmtpPass,SmtpSSL,SmtpFrom) " &
+                 "VALUES ('00000',9000500,'SER-0001','KEY-0001','2026-12-01','Av. Principal','Local 1','0212-5550000','empresa@localhost','localhost',2525,'','',0,'eldatia@localhost')")
+        Ejecutar("DELETE FROM SSNIVL")
+        Ejecutar("INSERT INTO SSNIVL (CodNivl,Descrip) VALUES (1,'Administrador')")
+    End Sub
+
+    ''' <summary>
+    ''' A user row of the test's own: the password's characters stand at the positions
+    ''' ConsultarUsuario reads, and the level "01" at the ones the SSNIVL join reads.
+    ''' </summary>
+    Sub UsuarioPrueba(Cod As String, Nombre As String, Movil As String, Clave As String)
+        Dim S1 = New String(" "c, 255).ToCharArray(), S2 = New String(" "c, 255).ToCharArray(), S3 = New String(" "c, 255).ToCharArray()
+        Dim Posiciones = {(S3, 174), (S1, 32), (S2, 89), (S3, 13), (S1, 206), (S3, 110), (S3, 144), (S2, 179), (S2, 8), (S3, 52)}
+        For i = 0 To Clave.Length - 1
+            Posiciones(i).Item1(Posiciones(i).Item2) = Clave(i)
+        Next
+        S2(192) = "0"c : S1(76) = "1"c
+        Ejecutar("DELETE FROM SSUSRS WHERE CodUsua=@p0", Cod)
+        Ejecutar("INSERT INTO SSUSRS (CodUsua,Descrip,Email,Movil,CodVend,SData1,SData2,SData3) VALUES (@p0,@p1,@p2,@p3,'',@p4,@p5,@p6)",
+                 Cod, Nombre, LCase(Cod) & "@localhost", Movil, New String(S1), New String(S2), New String(S3))
+    End Sub
+
+    ''' <summary>
+    ''' Installs from Form2 as a new user would: the profile of the ERP database EMPRESA becomes
+    ''' the active one and ELDATIA's objects exist. Returns the text the install step ends with.
+    ''' </summary>
+    Function Instalar() As String
+        DatosBase()
+        If IO.File.Exists(EldaTia.Conex.Dir_ConexApp) Then IO.File.Delete(EldaTia.Conex.Dir_ConexApp)
+        Form2.Show()
+        Form2.TextBox1.Text = Instancia
+        Form2.TextBox2.Text = BaseDatos
+        Form2.TextBox3.Text = Usuario
+        Form2.TextBox4.Text = Clave
+        Form2.TextBox5.Text = "Empresa de Prueba"
+        Form2.ComboBox1.Text = "Venezuela"
+        Form2.Button1.PerformClick()
+        Instalar = Form2.Label1.Text
+        Form2.Close()
+    End Function
 End Module

@@ -22,6 +22,7 @@ Module Runner
             Catch ex As TargetInvocationException
                 Failed += 1
                 Console.WriteLine("FAIL " & Test.Name & ": " & ex.InnerException.ToString())
+                Console.WriteLine("  messages shown: " & String.Join(" | ", Dialogs.Messages))
             Finally
                 Dialogs.Stop()
             End Try

@@ -53,7 +53,7 @@ Partial Class Form1
         Me.Panel2.Controls.Add(Me.Button3)
         Me.Panel2.Location = New System.Drawing.Point(5, 5)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(320, 240)
+        Me.Panel2.Size = New System.Drawing.Size(320, 230)
         Me.Panel2.TabIndex = 100
         '
         'Panel1
@@ -62,16 +62,16 @@ Partial Class Form1
         Me.Panel1.Controls.Add(Me.Label3)
         Me.Panel1.Controls.Add(Me.ProgressBar1)
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.Panel1.Location = New System.Drawing.Point(3, 170)
+        Me.Panel1.Location = New System.Drawing.Point(3, 162)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(314, 66)
+        Me.Panel1.Size = New System.Drawing.Size(314, 60)
         Me.Panel1.TabIndex = 101
         Me.Panel1.Visible = False
         '
         'Label3
         '
         Me.Label3.ForeColor = System.Drawing.Color.Black
-        Me.Label3.Location = New System.Drawing.Point(8, 8)
+        Me.Label3.Location = New System.Drawing.Point(8, 6)
         Me.Label3.Name = "Label3"
         Me.Label3.Size = New System.Drawing.Size(296, 18)
         Me.Label3.TabIndex = 102
@@ -80,7 +80,7 @@ Partial Class Form1
         '
         'ProgressBar1
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(8, 32)
+        Me.ProgressBar1.Location = New System.Drawing.Point(8, 28)
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.Size = New System.Drawing.Size(296, 20)
         Me.ProgressBar1.TabIndex = 103
@@ -190,7 +190,7 @@ Partial Class Form1
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.ClientSize = New System.Drawing.Size(330, 250)
+        Me.ClientSize = New System.Drawing.Size(330, 240)
         Me.Controls.Add(Me.Panel2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "Form1"

@@ -77,7 +77,7 @@ Partial Class Form2
         Me.Panel2.Controls.Add(Me.Button3)
         Me.Panel2.Location = New System.Drawing.Point(5, 5)
         Me.Panel2.Name = "Panel2"
-        Me.Panel2.Size = New System.Drawing.Size(400, 340)
+        Me.Panel2.Size = New System.Drawing.Size(400, 375)
         Me.Panel2.TabIndex = 100
         '
         'Panel1
@@ -86,16 +86,16 @@ Partial Class Form2
         Me.Panel1.Controls.Add(Me.Label1)
         Me.Panel1.Controls.Add(Me.ProgressBar1)
         Me.Panel1.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me.Panel1.Location = New System.Drawing.Point(3, 270)
+        Me.Panel1.Location = New System.Drawing.Point(3, 255)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(394, 66)
+        Me.Panel1.Size = New System.Drawing.Size(394, 60)
         Me.Panel1.TabIndex = 101
         Me.Panel1.Visible = False
         '
         'Label1
         '
         Me.Label1.ForeColor = System.Drawing.Color.Black
-        Me.Label1.Location = New System.Drawing.Point(8, 8)
+        Me.Label1.Location = New System.Drawing.Point(8, 6)
         Me.Label1.Name = "Label1"
         Me.Label1.Size = New System.Drawing.Size(376, 18)
         Me.Label1.TabIndex = 102
@@ -104,7 +104,7 @@ Partial Class Form2
         '
         'ProgressBar1
         '
-        Me.ProgressBar1.Location = New System.Drawing.Point(8, 32)
+        Me.ProgressBar1.Location = New System.Drawing.Point(8, 28)
         Me.ProgressBar1.Name = "ProgressBar1"
         Me.ProgressBar1.Size = New System.Drawing.Size(376, 20)
         Me.ProgressBar1.TabIndex = 103
@@ -272,7 +272,7 @@ Partial Class Form2
         Me.Button2.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button2.ForeColor = System.Drawing.Color.White
         Me.Button2.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
-        Me.Button2.Location = New System.Drawing.Point(25, 285)
+        Me.Button2.Location = New System.Drawing.Point(25, 330)
         Me.Button2.Name = "Button2"
         Me.Button2.Size = New System.Drawing.Size(86, 24)
         Me.Button2.TabIndex = 10
@@ -289,7 +289,7 @@ Partial Class Form2
         Me.Button1.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.Button1.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button1.ForeColor = System.Drawing.Color.White
-        Me.Button1.Location = New System.Drawing.Point(210, 285)
+        Me.Button1.Location = New System.Drawing.Point(210, 330)
         Me.Button1.Name = "Button1"
         Me.Button1.Size = New System.Drawing.Size(78, 24)
         Me.Button1.TabIndex = 8
@@ -306,7 +306,7 @@ Partial Class Form2
         Me.Button3.FlatStyle = System.Windows.Forms.FlatStyle.Flat
         Me.Button3.Font = New System.Drawing.Font("Calibri", 9.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Button3.ForeColor = System.Drawing.Color.White
-        Me.Button3.Location = New System.Drawing.Point(292, 285)
+        Me.Button3.Location = New System.Drawing.Point(292, 330)
         Me.Button3.Name = "Button3"
         Me.Button3.Size = New System.Drawing.Size(78, 24)
         Me.Button3.TabIndex = 9
@@ -318,7 +318,7 @@ Partial Class Form2
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
-        Me.ClientSize = New System.Drawing.Size(410, 350)
+        Me.ClientSize = New System.Drawing.Size(410, 385)
         Me.Controls.Add(Me.Panel2)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
         Me.Name = "Form2"

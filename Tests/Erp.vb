@@ -6,6 +6,9 @@ Imports System.Data.SqlClient
 ''' </summary>
 Module Erp
     Public Const Instancia As String = "localhost", BaseDatos As String = "EMPRESA", Usuario As String = "sa", Clave As String = "Saint.2024"
+    ' The SMTP listener of stubs/start-hosts.sh keeps each mail as a file in run/mail (the tests run in run/tests).
+    Public Const PuertoSmtp As Integer = 2525
+    Public ReadOnly Buzon As String = IO.Path.GetFullPath("../mail/new")
     Public ReadOnly CadConex As String = "Data Source=" & Instancia & "; initial catalog = " & BaseDatos & "; user id =" & Usuario & "; password =" & Clave
 
     Function Tabla(Sql As String, ParamArray Valores() As Object) As DataTable
@@ -37,7 +40,7 @@ Module Erp
     Sub DatosBase()
         Ejecutar("DELETE FROM SACONF")
         Ejecutar("INSERT INTO SACONF (CodSucu,IdVersion,NroSerial,KeySerial,MesCurso,Direc1,Direc2,Telef,Email,SmtpServer,SmtpPort,SmtpUser,SmtpPass,SmtpSSL,SmtpFrom) " &
-                 "VALUES ('00000',9000500,'SER-0001','KEY-0001','2026-12-01','Av. Principal','Local 1','0212-5550000','empresa@localhost','localhost',2525,'','',0,'eldatia@localhost')")
+                 "VALUES ('00000',9000500,'SER-0001','KEY-0001','2026-12-01','Av. Principal','Local 1','0212-5550000','empresa@localhost','localhost'," & PuertoSmtp & ",'','',0,'eldatia@localhost')")
         Ejecutar("DELETE FROM SSNIVL")
         Ejecutar("INSERT INTO SSNIVL (CodNivl,Descrip) VALUES (1,'Administrador')")
     End Sub
@@ -76,4 +79,11 @@ Module Erp
         Instalar = Form2.Label1.Text
         Form2.Close()
     End Function
+    ''' <summary>
+    ''' Installs unless the active profile already is the test database's.
+    ''' </summary>
+    Sub Preparar()
+        If EldaTia.Conex.CadConexDLL() <> CadConex Then Instalar()
+        DatosBase()
+    End Sub
 End Module

@@ -38,3 +38,67 @@ Module InstallTests
         Same(1, EldaTia.Conex.MostrarConexionesAPP().Rows.Count, "profiles after installing again")
     End Sub
 End Module
+
+''' <summary>
+''' Jobs 1 and 2: the start at Form1 and the log in.
+''' </summary>
+Module StartTests
+    Sub TestStartTakesProfileAndUpdatesOlderVersion()
+        Erp.Preparar()
+        EldaTia.Conex.ConxSQL = ""
+        Erp.Ejecutar("UPDATE DMXPARAM SET IdVersion=1 WHERE App='ELDATIA'")
+        Form1.Show()
+        Same(Erp.CadConex, EldaTia.Conex.ConxSQL, "connection of the active profile")
+        Same(CInt(Replace(EldaTia.Conex.IdVersion, ".", "")), CInt(Erp.Valor("SELECT IdVersion FROM DMXPARAM WHERE App='ELDATIA'")), "version after the update steps")
+        Check(Not Form2.Visible, "no connection screen with a profile")
+    End Sub
+
+    Sub TestStartWithoutProfileOpensForm2()
+        Erp.Preparar()
+        Dim Archivo = EldaTia.Conex.Dir_ConexApp
+        IO.File.Move(Archivo, Archivo & ".bak")
+        Try
+            Dim Abierto As Boolean
+            Dialogs.Actions("Form2") = Sub(f)
+                                           Abierto = True
+                                           f.Close()
+                                       End Sub
+            Form1.Show()
+            Check(Abierto, "Form2 opens when there is no profile")
+        Finally
+            IO.File.Move(Archivo & ".bak", Archivo)
+        End Try
+    End Sub
+
+    Function Ingresar(Usuario As String, Clave As String) As Boolean
+        Form1.Show()
+        Form1.TextBox1.Text = Usuario
+        Form1.TextBox2.Text = Clave
+        Form1.Button1.PerformClick()
+        Return Form5.Visible
+    End Function
+
+    Sub TestLogInOpensMainWindowAndKeepsSignature()
+        Erp.Preparar()
+        Erp.UsuarioPrueba("PRUEBA", "Usuario de Prueba", "0414-5550001", "clave1")
+        Check(Ingresar("PRUEBA", "clave1"), "Form5 opens")
+        Check(Not Form1.Visible, "Form1 is hidden")
+        With EldaTia.My.MySettings.Default
+            Same("Usuario de Prueba", .DesUsua, "name for the signature")
+            Same("0414-5550001", .TlfUsua, "phone for the signature")
+            Same("Administrador", .DesNivl, "level for the signature")
+            Same("prueba@localhost", .DesEmail, "e-mail")
+        End With
+    End Sub
+
+    Sub TestLogInRefusesWrongPasswordUnknownUserAndEmptyFields()
+        Erp.Preparar()
+        Erp.UsuarioPrueba("PRUEBA", "Usuario de Prueba", "0414-5550001", "clave1")
+        Check(Not Ingresar("PRUEBA", "clave2"), "wrong password")
+        Check(Dialogs.Shown("Clave incorrecta"), "wrong password message")
+        Check(Not Ingresar("NADIE", "clave1"), "unknown user")
+        Check(Dialogs.Shown("El usuario no existe"), "unknown user message")
+        Check(Not Ingresar("PRUEBA", ""), "empty password")
+        Check(Dialogs.Shown("Ingrese usuario y clave"), "empty fields message")
+    End Sub
+End Module

@@ -6,7 +6,7 @@ SET search_path TO tsql, public;
 
 -- Catalog: SQL Server databases (one schema each, lower-case name), procedures, spellings of column names.
 CREATE TABLE IF NOT EXISTS tsql.databases (dbid serial, name citext PRIMARY KEY);
-INSERT INTO tsql.databases (name) VALUES ('master') ON CONFLICT DO NOTHING;
+INSERT INTO tsql.databases (name) SELECT 'master' WHERE NOT EXISTS (SELECT 1 FROM tsql.databases WHERE name = 'master');
 CREATE TABLE IF NOT EXISTS tsql.procedures (id serial, db text, name citext, body text, PRIMARY KEY (db, name));
 CREATE TABLE IF NOT EXISTS tsql.spellings (lname text PRIMARY KEY, spelling text);
 

@@ -23,7 +23,11 @@ if ! (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null; then
   for i in $(seq 50); do (exec 3<>/dev/tcp/127.0.0.1/1433) 2>/dev/null && break; sleep 0.2; done
 fi
 
-[ -e /tmp/.X11-unix/X99 ] || { nohup Xvfb :99 -screen 0 1280x800x24 >"$run/xvfb.log" 2>&1 & sleep 1; }
+if ! pgrep -f "Xvfb :99" >/dev/null; then
+  rm -f /tmp/.X99-lock /tmp/.X11-unix/X99
+  nohup Xvfb :99 -screen 0 1280x800x24 >"$run/xvfb.log" 2>&1 &
+  sleep 1
+fi
 
 if ! (exec 3<>/dev/tcp/127.0.0.1/2525) 2>/dev/null; then
   nohup python3 -m aiosmtpd -n -l localhost:2525 -c aiosmtpd.handlers.Mailbox "$run/mail" >"$run/smtp.log" 2>&1 &

@@ -28,7 +28,7 @@ Module InstallTests
         Next
         Dim Eldatia1 = Objetos("USE ELDATIA SELECT name FROM sysobjects")
         Check(Eldatia1.Contains("DOCINSTAL") And Eldatia1.Contains("DOCCNX"), Eldatia1)
-        Dim Filas = Function() String.Join(";", {"SELECT COUNT(*) FROM DMXPARAM", "SELECT COUNT(*) FROM DOCCONFIG", "SELECT COUNT(*) FROM SSUSRS", "USE ELDATIA SELECT COUNT(*) FROM DocInstal"}.Select(Function(q) CStr(Erp.Valor(q))))
+        Dim Filas = Function() String.Join(";", {"SELECT COUNT(*) FROM DMXPARAM", "SELECT COUNT(*) FROM DOCCONFIG", "SELECT COUNT(*) FROM SSUSRS WHERE CodUsua='SOLDANEX'", "USE ELDATIA SELECT COUNT(*) FROM DocInstal"}.Select(Function(q) CStr(Erp.Valor(q))))
         Dim Antes = Filas()
         Same("1;1;1;1", Antes, "rows of DMXPARAM, DOCCONFIG, SSUSRS (SOLDANEX) and DocInstal")
 

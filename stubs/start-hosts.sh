@@ -30,7 +30,7 @@ if ! pgrep -f "Xvfb :99" >/dev/null; then
 fi
 
 if ! (exec 3<>/dev/tcp/127.0.0.1/2525) 2>/dev/null; then
-  nohup python3 -m aiosmtpd -n -l localhost:2525 -c aiosmtpd.handlers.Mailbox "$run/mail" >"$run/smtp.log" 2>&1 &
+  nohup /usr/bin/python3 -m aiosmtpd -n -l localhost:2525 -c aiosmtpd.handlers.Mailbox "$run/mail" >"$run/smtp.log" 2>&1 &
   sleep 1
 fi
 echo "hosts ready: PostgreSQL 5499, SQL Server stand-in 1433, Xvfb :99, SMTP 2525 (mail in $run/mail)"

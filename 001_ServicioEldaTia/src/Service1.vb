@@ -281,6 +281,7 @@ Public Class Service1
     Private Sub InitializeComponent()
         components = New System.ComponentModel.Container()
         Me.ServiceName = "Service1"
+        Me.CanPauseAndContinue = True
     End Sub
 
 End Class

@@ -38,7 +38,8 @@ Module Dialogs
             ElseIf Actions.ContainsKey(Nombre) Then
                 Dim Accion = Actions(Nombre)
                 Actions.Remove(Nombre)
-                Accion(Abierto)
+                ' Posted, so that a message box the action opens is answered by the next tick.
+                Abierto.BeginInvoke(Sub() Accion(Abierto))
             End If
         Next
     End Sub

@@ -11,6 +11,14 @@ Module Erp
     Public ReadOnly Buzon As String = IO.Path.GetFullPath("../mail/new")
     Public ReadOnly CadConex As String = "Data Source=" & Instancia & "; initial catalog = " & BaseDatos & "; user id =" & Usuario & "; password =" & Clave
 
+    ''' <summary>
+    ''' The one mail with this subject that the listener received since Desde, as its raw text.
+    ''' </summary>
+    Function Correo(Asunto As String, Desde As Date) As String
+        Return IO.Directory.GetFiles(Buzon).Where(Function(f) IO.File.GetLastWriteTime(f) >= Desde).
+            Select(Function(f) IO.File.ReadAllText(f)).Single(Function(t) t.Contains("Subject: " & Asunto))
+    End Function
+
     Function Tabla(Sql As String, ParamArray Valores() As Object) As DataTable
         Using cn As New SqlConnection(CadConex), cmd As New SqlCommand(Sql, cn)
             For i = 0 To Valores.Length - 1

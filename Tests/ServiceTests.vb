@@ -85,8 +85,7 @@ Module ServiceTests
         Finally
             IO.File.Delete(Pdf)
         End Try
-        Dim Correo = IO.Directory.GetFiles(Erp.Buzon).Where(Function(f) IO.File.GetLastWriteTime(f) >= Desde).
-            Select(Function(f) IO.File.ReadAllText(f)).Single(Function(t) t.Contains("Subject: Ventas " & Ayer))
+        Dim Correo = Erp.Correo("Ventas " & Ayer, Desde)
         Dim Cabecera = Correo.Substring(0, Correo.IndexOf(vbLf & vbLf))
         Check(Cabecera.Contains("To: gerente@localhost") And Cabecera.Contains("Cc: ventas@localhost"), Cabecera)
         ' The listener records the SMTP envelope's recipients in X-RcptTo, its last header.

@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Starts the hosts these machines lack, for tries and tests (README): PostgreSQL behind the SQL Server
-# stand-in, the stand-in itself with an empty ERP database EMPRESA, Xvfb on :99 and an SMTP listener on
+# stand-in, the stand-in itself with an empty ERP database EMPRESA, Xvfb on :99 with openbox, and an SMTP listener on
 # localhost:2525 that keeps each mail in run/mail. Each is left alone when it already runs.
 set -euo pipefail
 root=$(cd "$(dirname "$0")/.." && pwd)
@@ -28,9 +28,11 @@ if ! pgrep -f "Xvfb :99" >/dev/null; then
   nohup Xvfb :99 -screen 0 1280x800x24 >"$run/xvfb.log" 2>&1 &
   sleep 1
 fi
+# A window manager on that display: minimising and maximising are its work.
+pgrep -x openbox >/dev/null || { DISPLAY=:99 nohup openbox >"$run/openbox.log" 2>&1 & sleep 1; }
 
 if ! (exec 3<>/dev/tcp/127.0.0.1/2525) 2>/dev/null; then
   nohup /usr/bin/python3 -m aiosmtpd -n -l localhost:2525 -c aiosmtpd.handlers.Mailbox "$run/mail" >"$run/smtp.log" 2>&1 &
   sleep 1
 fi
-echo "hosts ready: PostgreSQL 5499, SQL Server stand-in 1433, Xvfb :99, SMTP 2525 (mail in $run/mail)"
+echo "hosts ready: PostgreSQL 5499, SQL Server stand-in 1433, Xvfb :99 (openbox), SMTP 2525 (mail in $run/mail)"

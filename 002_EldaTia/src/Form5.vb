@@ -442,6 +442,8 @@ Public Class Form5
     Private Sub Button7_Click(sender As Object, e As EventArgs) Handles Button7.Click
         'Timer Bucle
         My.Computer.Audio.Play(My.Resources.Windows_Navigation_Start, AudioPlayMode.Background)
+        Primer = False
+        C = 0
         Timer1.Start()
 
         ' Apagar leaves Button8 enabled so the timed cycle can still be stopped.
@@ -636,7 +638,7 @@ Public Class Form5
         ActualizarTiempo()
 
         ' Primer makes the first tick after Button7 start a run at once instead of waiting SegConf
-        ' ticks. RunWorkerCompleted sets it back to False.
+        ' ticks. Button7 sets it back to False.
         If Not Primer Then
             RichTextBox1.Visible = True
             If BackgroundWorker1.IsBusy <> True Then
@@ -673,9 +675,7 @@ Public Class Form5
 
     Private Sub BackgroundWorker1_RunWorkerCompleted(sender As Object, e As ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
 
-        Primer = False
-        ' Prender stops Timer1, so a finished worker run also ends the timed cycle until Button7
-        ' is pressed again.
+        ' Timer1 keeps running, so the next run starts after SegConf ticks until Button8 stops it.
         Prender()
         Label1.Text = "Duración: " & Hora & " Horas " & Minuto & " Minutos " & Segundo & " Seg "
         ' The counters are reset only after the duration has been shown, so the next run starts
@@ -709,7 +709,6 @@ Public Class Form5
         Button10.Enabled = True
         Button11.Enabled = True
         RichTextBox1.Visible = False
-        Timer1.Stop()
 
     End Sub
     Public Sub LogStatusSync(ByRef Cadena_F As String)
@@ -947,6 +946,8 @@ Public Class Form5
                         Dim Email As String = FilaReg.Cells("Email").FormattedValue
                         Dim ListPdf As String = "" 'Reportes creados para enviar
                         Dim PosImag As String = "" 'Indices de las filas del DataMail
+                        CodCliC = ""
+                        CodProvC = ""
 
                         RutaRepPdf = RutaConf & TipoCadena & ID & "_" & Email & "\"
                         My.Computer.FileSystem.CreateDirectory(RutaRepPdf)

@@ -234,10 +234,10 @@ Module MainWindowTests
         Dim Pdfs = Erp.Tabla("SELECT TipoDoc,NumeroD,CodTarea FROM DOCTAREAS WHERE ID='C001'").AsEnumerable().
             Select(Function(r) Carpeta & Replace(CStr(r(0)), "/", "") & "_" & CStr(r(1)) & "_CT_" & CStr(r(2)) & ".pdf").ToList()
         Check(Pdfs.Count = 2 And Pdfs.All(Function(p) IO.File.Exists(p)), "C001's PDFs in one folder")
-        Dim Lista = String.Join(";", Pdfs) & ";"
+        Dim Adjuntos = String.Join(";", Pdfs) & ";"
         Dim Desde = Now.AddSeconds(-1)
         EldaTia.Email.MostrarConfEmailSaint()
-        Same("", EldaTia.Email.Enviar_Correo("c001@localhost", "", "", "Doc " & EldaTia.My.Settings.EmpAct, Form5.CuerpoEmail(Lista), Lista.TrimEnd(";"c)), "send")
+        Same("", EldaTia.Email.Enviar_Correo("c001@localhost", "", "", "Doc " & EldaTia.My.Settings.EmpAct, Form5.CuerpoEmail(Adjuntos), Adjuntos.TrimEnd(";"c)), "send")
         Dim Correo = Erp.Correo("Doc " & EldaTia.My.Settings.EmpAct, Desde)
         Same(2, Correo.Split({"content-disposition: attachment"}, StringSplitOptions.None).Length - 1, "attachments in one mail")
     End Sub

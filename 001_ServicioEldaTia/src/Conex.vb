@@ -28,6 +28,13 @@ Module Conex
         Return Nothing
     End Function
 
+    ''' <summary>
+    ''' A profile's SQL Server connection string, in the form the app's Reportes.ImprimirRPT builds.
+    ''' </summary>
+    Function CadenaSQL(Perfil As Dictionary(Of String, String)) As String
+        Return "Data Source=" & Perfil("DesIstan") & "; initial catalog = " & Perfil("DesBD") & "; user id =" & Perfil("Usuario") & "; password =" & Perfil("Pass")
+    End Function
+
     Function Conexion() As Boolean
         cnn = New SqlConnection(ConxSQL)
         cnn.Open()
@@ -42,7 +49,7 @@ Module Conex
         Try
             Dim Perfil = PerfilActivo()
             If Perfil Is Nothing Then Return "Error sin conexión activa en " & Dir_ConexApp
-            ConxSQL = "Data Source=" & Perfil("DesIstan") & "; initial catalog = " & Perfil("DesBD") & "; user id =" & Perfil("Usuario") & "; password =" & Perfil("Pass")
+            ConxSQL = CadenaSQL(Perfil)
             Conexion()
             cnn.Close()
             Return "Conexión activa " & Perfil("Descrip")
@@ -59,8 +66,7 @@ Module Conex
         Try
             Dim Perfil = PerfilActivo()
             If Perfil Is Nothing Then Return "Error|Sin conexión activa en " & Dir_ConexApp
-            Dim CNX_ = "Data Source=" & Perfil("DesIstan") & "; initial catalog = " & Perfil("DesBD") & "; user id =" & Perfil("Usuario") & "; password =" & Perfil("Pass")
-            Return "Provider= Sqlncli11.1;" & CNX_ & "|" & Perfil("DesIstan") & ";" & Perfil("DesBD") & ";" & Perfil("Usuario") & ";" & Perfil("Pass") & ";Yes"
+            Return "Provider= Sqlncli11.1;" & CadenaSQL(Perfil) & "|" & Perfil("DesIstan") & ";" & Perfil("DesBD") & ";" & Perfil("Usuario") & ";" & Perfil("Pass") & ";Yes"
         Catch ex As Exception
             Return "Error|" & ex.Message
         End Try

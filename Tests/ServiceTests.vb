@@ -61,21 +61,26 @@ Module ServiceTests
         Check(Not S.T.Enabled, "timer stops on stop")
     End Sub
 
-    Sub TestDailyReportEndsInLibraryErrorAndMailPartReachesListener()
+    Sub TestDailyReportMakesPdfThroughLibraryAndMailPartReachesListener()
         Erp.Preparar()
         Ajustes(Plantilla(), "")
         Dim Ayer = Format(Now.AddDays(-1), "yyyy-MM-dd")
         Dim Pdf = ServicioEldaTia.My.MyProject.Application.Info.DirectoryPath & "\DocReport\Ventas-" & Ayer & ".pdf"
-        If IO.File.Exists(Pdf) Then IO.File.Delete(Pdf)
-        For Each Version In {9000601, 9000602}
-            Erp.Ejecutar("UPDATE SACONF SET IdVersion=@p0", Version)
+        ' V1 below SACONF IdVersion 9000602 with the first connection string, V2 from there with the second.
+        For Each Caso In {(9000601, "V1", "Provider= Sqlncli11.1;" & Erp.CadConex), (9000602, "V2", "localhost;EMPRESA;sa;Saint.2024;Yes")}
+            If IO.File.Exists(Pdf) Then IO.File.Delete(Pdf)
+            Erp.Ejecutar("UPDATE SACONF SET IdVersion=@p0", Caso.Item1)
             Dim Log = Correr()
-            Check(Log.Contains(" . . . Creando Reporte 1 . . . " & vbNewLine & "Error con DLL reportes Saint" & vbNewLine & "string marshalling conversion 35 not implemented"), Version & ": " & Log)
-            Check(Not IO.File.Exists(Pdf), "no PDF")
+            Check(Log.Contains(" . . . Creando Reporte 1 . . . " & vbNewLine & ". . . Reporte Creado con éxito . . ." & vbNewLine &
+                               ". . . Probando conexión a internet . . ." & vbNewLine & ". . . Sin conexión a internet para enviar email . . ."), Caso.Item2 & ": " & Log)
+            Dim Texto = IO.File.ReadAllText(Pdf)
+            Check(Texto.Contains("(PrnReports_" & Caso.Item2 & ".dll ImprimirRPT, device PDF)") And Texto.Contains("(Connection: ) Tj" & vbLf & "(" & Caso.Item3 & ")") And
+                  Texto.Contains("(Report: ) Tj" & vbLf & "(" & Plantilla() & ")"), "library, connection and report: " & Texto)
+            Check(Texto.Contains("(:FECHAINI = '" & Ayer & " 00:00:00')") And Texto.Contains("(:FECHAFIN = '" & Format(Now, "yyyy-MM-dd") & " 23:59:59')"), "yesterday's start and today's end: " & Texto)
         Next
 
-        ' The mail part behind the internet check, with the service's own arguments and a PDF.
-        IO.File.WriteAllText(Pdf, "%PDF-1.4" & vbLf & "%%EOF" & vbLf)
+        ' The mail part behind the internet check, with the service's own arguments and the report's PDF.
+        Dim Inicio = Convert.ToBase64String(IO.File.ReadAllBytes(Pdf)).Substring(0, 60)
         Dim Desde = Now.AddSeconds(-1)
         Try
             Same("", ServicioEldaTia.Email.MostrarConfEmailSaint(), "mail settings")
@@ -93,7 +98,7 @@ Module ServiceTests
         Check(Sobre.Contains("gerente@localhost") And Sobre.Contains("auditor@localhost") And Sobre.Contains("ventas@localhost"), Sobre)
         Check(Not Cabecera.Replace(Sobre, "").Contains("auditor"), "hidden copy not in the headers")
         Check(Correo.Contains("Envio automatico de la aplicacion Saint Restaurante"), "body from CuerpoEmail")
-        Check(Correo.Contains("content-type: application/pdf; name=") And Correo.Contains("JVBERi0xLjQKJSVFT0YK"), "PDF attached")
+        Check(Correo.Contains("content-type: application/pdf; name=") And Correo.Contains(Inicio), "PDF attached")
     End Sub
 
     Sub TestReportRunStopsAtMissingReportFileEmptyPathsAndMissingConnection()

@@ -48,8 +48,8 @@ Module Reportes
     End Function
 
     'Anterior (por algun motivo encripta la info de la conexión)
-    Public Declare Ansi Function ImprimirRPT_V1 Lib "C:\SOLDANEX\PrnReports_V1.dll" Alias "ImprimirRPT" (ByRef sConecction As String, ByRef sTypeRep As String, ByRef sFormatName As String, ByRef sPrinter As String, ByRef sCopy As String, ByRef sfldnames As String, ByRef sfldvalues As String, ByRef sOperadores As String, ByRef sDevice As String) As Integer
+    Public Declare Ansi Function ImprimirRPT_V1 Lib "C:\SOLDANEX\PrnReports_V1.dll" Alias "ImprimirRPT" (ByVal sConecction As String, ByVal sTypeRep As String, ByVal sFormatName As String, ByVal sPrinter As String, ByVal sCopy As String, ByVal sfldnames As String, ByVal sfldvalues As String, ByVal sOperadores As String, ByVal sDevice As String) As Integer
 
     'Actual (con la ruta de la conexión encriptada)
-    Public Declare Ansi Function ImprimirRPT_V2 Lib "C:\SOLDANEX\PrnReports_V2.dll" Alias "ImprimirRPT" (ByRef sConecction As String, ByRef sTypeRep As String, ByRef sFormatName As String, ByRef sPrinter As String, ByRef sCopy As String, ByRef sfldnames As String, ByRef sfldvalues As String, ByRef sOperadores As String, ByRef sDevice As String) As Integer
+    Public Declare Ansi Function ImprimirRPT_V2 Lib "C:\SOLDANEX\PrnReports_V2.dll" Alias "ImprimirRPT" (ByVal sConecction As String, ByVal sTypeRep As String, ByVal sFormatName As String, ByVal sPrinter As String, ByVal sCopy As String, ByVal sfldnames As String, ByVal sfldvalues As String, ByVal sOperadores As String, ByVal sDevice As String) As Integer
 End Module

@@ -1,5 +1,5 @@
 /* Stand-in for the ERP's report library PrnReports_V1.dll / PrnReports_V2.dll (a Windows DLL and renderer).
-   Writes a one-page PDF naming the report, the library and the fields passed. Build with -DV1 or -DV2. */
+   Writes a one-page PDF naming the report, the library, the connection and the fields passed. Build with -DV1 or -DV2. */
 #include <stdio.h>
 #include <string.h>
 #ifdef V2
@@ -38,7 +38,7 @@ static int item(const char **p, const char **start) {
     return n;
 }
 
-static int report(const char *func, char *sFormatName, char *sPrinter, char *sfldnames,
+static int report(const char *func, char *sConecction, char *sFormatName, char *sPrinter, char *sfldnames,
                   char *sfldvalues, char *sOperadores, char *sDevice) {
     char path[1024], lib[64];
     const char *n = sfldnames ? sfldnames : "", *v = sfldvalues ? sfldvalues : "", *o = sOperadores ? sOperadores : "";
@@ -55,6 +55,7 @@ static int report(const char *func, char *sFormatName, char *sPrinter, char *sfl
     line(16, y, "Report: ", sFormatName, strlen(sFormatName));
     snprintf(lib, sizeof lib, "PrnReports_%s.dll %s, device %s", LIB, func, sDevice ? sDevice : "");
     line(11, y -= 24, "Library: ", lib, strlen(lib));
+    if (sConecction) line(11, y -= 16, "Connection: ", sConecction, strlen(sConecction));
     while (*n && y > 40) {
         const char *ns, *vs, *os;
         int nl = item(&n, &ns), vl = item(&v, &vs), ol = item(&o, &os);
@@ -85,12 +86,12 @@ static int report(const char *func, char *sFormatName, char *sPrinter, char *sfl
 
 int ImprimirRPT(char *sConecction, char *sTypeRep, char *sFormatName, char *sPrinter, char *sCopy,
                 char *sfldnames, char *sfldvalues, char *sOperadores, char *sDevice) {
-    return report("ImprimirRPT", sFormatName, sPrinter, sfldnames, sfldvalues, sOperadores, sDevice);
+    return report("ImprimirRPT", sConecction, sFormatName, sPrinter, sfldnames, sfldvalues, sOperadores, sDevice);
 }
 
 #ifdef V2
 int ImprimirNOM(char *sConecction, char *sTypeRep, char *sFormatName, char *sPrinter, char *sCopy,
                 char *sfldnames, char *sfldvalues, char *sOperadores, char *sDevice) {
-    return report("ImprimirNOM", sFormatName, sPrinter, sfldnames, sfldvalues, sOperadores, sDevice);
+    return report("ImprimirNOM", sConecction, sFormatName, sPrinter, sfldnames, sfldvalues, sOperadores, sDevice);
 }
 #endif

@@ -102,9 +102,10 @@ Module MainWindowTests
         Form5.ComboBox1.SelectedValue = "FAC"
         Evento(Form5.ComboBox1, "OnSelectionChangeCommitted", EventArgs.Empty)
         Same("00001,00003", Lista(), "type list narrows")
-        Form5.TextBox1.Text = "*Dos"
+        ' The box types upper case; the client's name is mixed case ("Cliente Dos").
+        Form5.TextBox1.Text = "*DOS"
         Enter(Form5.TextBox1)
-        Same("00003", Lista(), "text filter on Enter, * as wildcard")
+        Same("00003", Lista(), "text filter on Enter, * as wildcard, without regard to case")
         Form5.TextBox1.Text = ""
         Form5.ComboBox1.SelectedValue = ""
         Form5.DateTimePicker1.Value = Hoy.AddDays(-20)

@@ -348,7 +348,7 @@ Public Class TSqlSession
     End Function
 
     Private Sub UseDb(n As String)
-        Q("SET search_path TO """ & n.ToLowerInvariant() & """, tsql, public")
+        Q("SET search_path TO """ & n.ToLowerInvariant() & """, tsql, pg_catalog, public")
         dbName = n
     End Sub
 

@@ -28,14 +28,21 @@ CREATE OR REPLACE FUNCTION tsql.lt_dt(a timestamp, b text) RETURNS bool LANGUAGE
 CREATE OR REPLACE FUNCTION tsql.le_dt(a timestamp, b text) RETURNS bool LANGUAGE sql STABLE AS $$ SELECT a <= b::timestamp $$;
 CREATE OR REPLACE FUNCTION tsql.gt_dt(a timestamp, b text) RETURNS bool LANGUAGE sql STABLE AS $$ SELECT a > b::timestamp $$;
 CREATE OR REPLACE FUNCTION tsql.ge_dt(a timestamp, b text) RETURNS bool LANGUAGE sql STABLE AS $$ SELECT a >= b::timestamp $$;
+-- Text compares without regard to case, as under SQL Server's default collation (pg_catalog follows tsql in the search path).
+CREATE OR REPLACE FUNCTION tsql.eq_tt(a text, b text) RETURNS bool LANGUAGE sql IMMUTABLE AS $$ SELECT texteq(lower(a), lower(b)) $$;
+CREATE OR REPLACE FUNCTION tsql.ne_tt(a text, b text) RETURNS bool LANGUAGE sql IMMUTABLE AS $$ SELECT textne(lower(a), lower(b)) $$;
+CREATE OR REPLACE FUNCTION tsql.like_tt(a text, b text) RETURNS bool LANGUAGE sql IMMUTABLE AS $$ SELECT texticlike(a, b) $$;
+CREATE OR REPLACE FUNCTION tsql.nlike_tt(a text, b text) RETURNS bool LANGUAGE sql IMMUTABLE AS $$ SELECT texticnlike(a, b) $$;
 
--- SQL Server's implicit conversions: text + text joins, text compared with a number as a number, a date with a text as a date.
+-- SQL Server's implicit conversions: text + text joins, text compared with a number as a number, a date with a text as a date;
+-- text with text without regard to case.
 DO $$
 DECLARE o text[];
 BEGIN
   FOREACH o SLICE 1 IN ARRAY ARRAY[['+','text','text','cat'], ['=','text','numeric','eq_tn'], ['<>','text','numeric','ne_tn'],
       ['=','numeric','text','eq_nt'], ['<>','numeric','text','ne_nt'], ['=','timestamp','text','eq_dt'], ['<>','timestamp','text','ne_dt'],
-      ['<','timestamp','text','lt_dt'], ['<=','timestamp','text','le_dt'], ['>','timestamp','text','gt_dt'], ['>=','timestamp','text','ge_dt']] LOOP
+      ['<','timestamp','text','lt_dt'], ['<=','timestamp','text','le_dt'], ['>','timestamp','text','gt_dt'], ['>=','timestamp','text','ge_dt'],
+      ['=','text','text','eq_tt'], ['<>','text','text','ne_tt'], ['~~','text','text','like_tt'], ['!~~','text','text','nlike_tt']] LOOP
     BEGIN
       EXECUTE format('CREATE OPERATOR tsql.%s (LEFTARG = %s, RIGHTARG = %s, FUNCTION = tsql.%s)', o[1], o[2], o[3], o[4]);
     EXCEPTION WHEN duplicate_function THEN NULL;

@@ -88,6 +88,16 @@ Module Erp
         Form2.Close()
     End Function
     ''' <summary>
+    ''' The program's open connections to the SQL Server stand-in (pooled ones included), as ss lists them.
+    ''' </summary>
+    Function Abiertas() As Integer
+        Dim P = Process.Start(New ProcessStartInfo("ss", "-tnp") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim Lista = P.StandardOutput.ReadToEnd()
+        P.WaitForExit()
+        Return Lista.Split(vbLf(0)).Count(Function(l) l.Contains(":1433 ") And l.Contains("pid=" & Process.GetCurrentProcess().Id & ","))
+    End Function
+
+    ''' <summary>
     ''' Installs unless the active profile already is the test database's.
     ''' </summary>
     Sub Preparar()

@@ -91,6 +91,15 @@ Module StartTests
         End With
     End Sub
 
+    Sub TestInstallThenLogInInOneSessionLeavesNoConnectionOpen()
+        SqlClient.SqlConnection.ClearAllPools()
+        Same("Conexión Exitosa al 100 %", Erp.Instalar(), "install finished")
+        Erp.UsuarioPrueba("PRUEBA", "Usuario de Prueba", "0414-5550001", "clave1")
+        Check(Not Ingresar("PRUEBA", "clave2") And Ingresar("PRUEBA", "clave1"), "Form5 opens after installing in the same session")
+        ' The pool keeps one connection for reuse; every other one is closed after its query.
+        Same(1, Erp.Abiertas(), "connections open after install and log in")
+    End Sub
+
     Sub TestLogInRefusesWrongPasswordUnknownUserAndEmptyFields()
         Erp.Preparar()
         Erp.UsuarioPrueba("PRUEBA", "Usuario de Prueba", "0414-5550001", "clave1")

@@ -113,6 +113,16 @@ Module MainWindowTests
         Same("00002,00001", Lista(), "date range narrows")
     End Sub
 
+    Sub TestListRefreshesKeepConnectionsOpenSteady()
+        Abrir()
+        Form5.Button1.PerformClick()
+        Dim Antes = Erp.Abiertas()
+        For i = 1 To 20
+            Form5.Button1.PerformClick()
+        Next
+        Same(Antes, Erp.Abiertas(), "connections open after twenty list refreshes")
+    End Sub
+
     Sub TestPurchaseDocumentsListedAndNarrowed()
         Abrir()
         Form5.Button2.PerformClick()

@@ -11,7 +11,7 @@ pgdata=${PGDATA_DIR:-/tmp/eldatia-pgdata}
 if ! "$pgbin/pg_isready" -q -h 127.0.0.1 -p 5499; then
   mkdir -p "$pgdata"; chown postgres:postgres "$pgdata"
   [ -f "$pgdata/PG_VERSION" ] || runuser -u postgres -- "$pgbin/initdb" -D "$pgdata" -A trust -U postgres >/dev/null
-  runuser -u postgres -- "$pgbin/pg_ctl" -D "$pgdata" -o "-k /tmp -h 127.0.0.1 -p 5499" -l "$pgdata/server.log" -w start >/dev/null
+  runuser -u postgres -- "$pgbin/pg_ctl" -D "$pgdata" -o "-k /tmp -h 127.0.0.1 -p 5499 -c max_connections=300" -l "$pgdata/server.log" -w start >/dev/null
 fi
 psql -h 127.0.0.1 -p 5499 -U postgres -Atc "SELECT 1 FROM pg_database WHERE datname='sqlserver'" | grep -q 1 ||
   psql -h 127.0.0.1 -p 5499 -U postgres -qc "CREATE DATABASE sqlserver"

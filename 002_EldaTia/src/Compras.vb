@@ -207,6 +207,10 @@ ORDER BY FechaE desc")
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar EdoCuentaProv!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
 

@@ -574,6 +574,10 @@ Module Conex
             msg = ex.Message
             MessageBox.Show(msg, "Error mostrando SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -628,6 +632,10 @@ Module Conex
         Catch ex As Exception
             MsgBox("Error al mostrar regiones de SACONF", vbInformation, "Alerta de comando")
             Return Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -670,6 +678,10 @@ Module Conex
             msg = ex.Message
             MessageBox.Show(msg, "Error al ejecutar Query Mostrar DMXPARAM", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 
@@ -689,6 +701,10 @@ Module Conex
             End If
         Catch ex As Exception
             ImagEmp = Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Sub
 
@@ -760,6 +776,10 @@ Module Conex
             msg = ex.Message
             MessageBox.Show(msg, "Error al Mostrar estaciones", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = System.Data.ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
 
     End Function
@@ -807,6 +827,7 @@ Module Conex
                     Else
                         CadCon = Nothing
                     End If
+                    cnn.Close()
                 End If
             Else
                 CadCon = Nothing

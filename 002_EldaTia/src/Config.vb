@@ -104,6 +104,10 @@ Module Config
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar DOCCONFIG", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 

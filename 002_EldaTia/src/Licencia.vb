@@ -95,6 +95,10 @@ Module Licencia
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ver fecha Saint", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
     ''' <summary>
@@ -225,7 +229,6 @@ Module Licencia
     ''' </summary>
     Sub InsertarReg() 'ENVIO LOS DATOS A LA BASE DE DATOS LOCAL
         Try
-            Conexion()
             ' The row is keyed by the ERP serial from SACONF, not by My.Settings.LicenSaintClient.
             Dim LicenciaSaint As String = MostrarSaconf.Rows(0).Item("NroSerial").ToString
             Dim TablaProd As DataTable = MostrarProdRegNube(LicenciaSaint)
@@ -264,6 +267,8 @@ Module Licencia
                       WHEN NOT MATCHED THEN
                       INSERT (CNX,L1) VALUES (@CNX,@L1);"
 
+            ' Opened after MostrarSaconf, which opens and closes the shared cnn itself.
+            Conexion()
             Dim cmd As New SqlCommand(queryInsert, cnn)
             cmd.Parameters.AddWithValue("@CNX", LicenciaSaint)
             cmd.Parameters.AddWithValue("@L1", Datos)
@@ -298,6 +303,10 @@ Module Licencia
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al mostrar CNX", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
     ''' <summary>
@@ -356,6 +365,11 @@ Module Licencia
             Return Registro
         Catch ex As Exception
             Return ex.Message
+        Finally
+            ' VerFechaSaint replaces the shared cnn, so this query's own connection is closed.
+            If cmdSaint.Connection.State = ConnectionState.Open Then
+                cmdSaint.Connection.Close()
+            End If
         End Try
     End Function
     ''' <summary>

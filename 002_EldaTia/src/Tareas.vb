@@ -58,6 +58,10 @@ Module Tareas
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar tareas pendientes", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 

@@ -80,6 +80,10 @@ Module Usuarios
         Catch ex As Exception
             MsgBox("Error al ejecutar Query MostrarUsuarios", MsgBoxStyle.Information, "Alerta de comando")
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 

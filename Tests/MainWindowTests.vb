@@ -80,8 +80,10 @@ Module MainWindowTests
     Sub Esperar(Condicion As Func(Of Boolean), Segundos As Integer, Mensaje As String)
         Dim Hasta = Now.AddSeconds(Segundos)
         Do Until Condicion() Or Now > Hasta
+            ' The window paints while the test waits, as it does in front of a user.
+            Form5.Refresh()
             Application.DoEvents()
-            Threading.Thread.Sleep(50)
+            Threading.Thread.Sleep(5)
         Loop
         Check(Condicion(), Mensaje)
     End Sub

@@ -14,6 +14,11 @@ Module Runner
             Where(Function(m) args.Length = 0 OrElse args.Any(Function(a) m.Name.Contains(a))).
             OrderBy(Function(m) m.MetadataToken).ToList()
         For Each Test In Tests
+            ' A test that hangs the program fails the whole run after two minutes instead of waiting forever.
+            Dim Vigia As New Threading.Timer(Sub(o)
+                                                 Console.WriteLine("FAIL " & Test.Name & ": hangs")
+                                                 Process.GetCurrentProcess().Kill()
+                                             End Sub, Nothing, 120000, Threading.Timeout.Infinite)
             Try
                 Dialogs.Start()
                 Test.Invoke(Nothing, Nothing)
@@ -24,6 +29,7 @@ Module Runner
                 Console.WriteLine("FAIL " & Test.Name & ": " & ex.InnerException.ToString())
                 Console.WriteLine("  messages shown: " & String.Join(" | ", Dialogs.Messages))
             Finally
+                Vigia.Dispose()
                 Dialogs.Stop()
             End Try
         Next

@@ -713,6 +713,13 @@ Public Class Form5
     End Sub
     Public Sub LogStatusSync(ByRef Cadena_F As String)
 
+        ' The timed run's worker reaches the box on the form's own thread.
+        If InvokeRequired Then
+            Dim Cadena As String = Cadena_F
+            Invoke(New MethodInvoker(Sub() LogStatusSync(Cadena)))
+            Exit Sub
+        End If
+
         ' Refresh forces a repaint because EjecutarTareaUnica runs on the UI thread, where the box
         ' would otherwise not update until the whole run ends.
         RichTextBox1.Refresh()
@@ -732,6 +739,11 @@ Public Class Form5
     ''' is empty.
     ''' </summary>
     Public Sub GuardarLog()
+
+        If InvokeRequired Then
+            Invoke(New MethodInvoker(AddressOf GuardarLog))
+            Exit Sub
+        End If
 
         If RichTextBox1.Text <> "" Then
             Dim ruta As String = RutaLogTareas 'Ruta en donde se guardara el Archivo
@@ -885,9 +897,11 @@ Public Class Form5
                 CambiarStatusTarea(CodTA, ID_Stat) 'Se cambia el status de la tarea
                 ' The grid copy of Estatus is updated along with the stored status, so later
                 ' checks for "1" in the same run see the change.
-                DataMail.Rows(CInt(FilaDG)).Cells("Estatus").Value = ID_Stat 'Se cambia el status de la tarea
-                DataMail.Rows(CInt(FilaDG)).Cells("Stat").Value = IMG
-                DataMail.Refresh()
+                Invoke(New MethodInvoker(Sub()
+                                             DataMail.Rows(CInt(FilaDG)).Cells("Estatus").Value = ID_Stat 'Se cambia el status de la tarea
+                                             DataMail.Rows(CInt(FilaDG)).Cells("Stat").Value = IMG
+                                             DataMail.Refresh()
+                                         End Sub))
             End If
         Next
 
@@ -920,9 +934,11 @@ Public Class Form5
 
                 ' At the designer size DataMail starts at 361. A height of 172 ends it at 533,
                 ' clear of RichTextBox1 at 539. The full 211 would reach 572 and cover the log.
-                DataMail.Size = New Size(DataMail.Size.Width, 172)
-                Apagar()
-                RichTextBox1.Visible = True
+                Invoke(New MethodInvoker(Sub()
+                                             DataMail.Size = New Size(DataMail.Size.Width, 172)
+                                             Apagar()
+                                             RichTextBox1.Visible = True
+                                         End Sub))
 
                 '-------------------Crear Pdf Individual---------------------------------
                 Dim CodCliC As String = ""
@@ -965,7 +981,7 @@ Public Class Form5
                             Msj = "Estatus modificado a Pendiente . . ."
                             LogStatusSync(Msj)
                         End If
-                        Call PosicionarFilaDG_2("TipoDoc", "CodTarea", TipoDoc, CodTarea, DataMail)
+                        Invoke(New MethodInvoker(Sub() PosicionarFilaDG_2("TipoDoc", "CodTarea", TipoDoc, CodTarea, DataMail)))
 
                         For Each FilaReg2 As DataGridViewRow In DataMail.Rows
                             ' Cancellation is checked only here, once per grid row. Button8
@@ -1001,9 +1017,11 @@ Public Class Form5
                                         Dim RutaPdf As String = RutaRepPdf
 
                                         CambiarStatusTarea(CodTarea2, 2) 'Se cambia el status de la tarea a pendiente
-                                        DataMail.Rows(FilaReg2.Index).Cells("Estatus").Value = 2 'Se cambia el status de la tarea a pendiente
-                                        DataMail.Rows(FilaReg2.Index).Cells("Stat").Value = Imag2 'Se cambia el status de la tarea a pendiente
-                                        DataMail.Refresh()
+                                        Invoke(New MethodInvoker(Sub()
+                                                                     DataMail.Rows(FilaReg2.Index).Cells("Estatus").Value = 2 'Se cambia el status de la tarea a pendiente
+                                                                     DataMail.Rows(FilaReg2.Index).Cells("Stat").Value = Imag2 'Se cambia el status de la tarea a pendiente
+                                                                     DataMail.Refresh()
+                                                                 End Sub))
                                         Msj = ". . . Creando Reporte PDF " & NombreRep & " . . ."
                                         LogStatusSync(Msj)
                                         ' "/" is removed from the document type so it is not read
@@ -1019,9 +1037,11 @@ Public Class Form5
                                             LogStatusSync(ArrBol(1))
                                             Msj = CambiarStatusTarea(CodTarea2, 4) 'Se cambia el status de la tarea a 4 error
                                             LogStatusSync(Msj)
-                                            DataMail.Rows(FilaReg2.Index).Cells("Estatus").Value = 4 'Se cambia el status de la tarea a ERROR
-                                            DataMail.Rows(FilaReg2.Index).Cells("Stat").Value = Imag4 'Se cambia el status de la tarea a ERROR
-                                            DataMail.Refresh()
+                                            Invoke(New MethodInvoker(Sub()
+                                                                         DataMail.Rows(FilaReg2.Index).Cells("Estatus").Value = 4 'Se cambia el status de la tarea a ERROR
+                                                                         DataMail.Rows(FilaReg2.Index).Cells("Stat").Value = Imag4 'Se cambia el status de la tarea a ERROR
+                                                                         DataMail.Refresh()
+                                                                     End Sub))
                                             CambiarComentTarea(CodTarea2, Trim(ArrBol(1)))
                                         Else
                                             ' PosImag keeps DataMail row indexes, for example

@@ -42,17 +42,29 @@ Module ProfileTests
         Same("servidor2", Form2.TextBox1.Text, "instance picked into Form2")
         Same("Empresa Dos Renombrada", Form2.TextBox5.Text, "company picked into Form2")
 
-        ' Deleting asks first; the answer Yes removes the selected profile from the file.
+        ' Deleting asks first; the answer Yes removes the clicked profile from the list and the file, the last one too.
         Form3.Show()
-        Form3.Conexiones.ClearSelection()
-        Form3.Conexiones.CurrentCell = Form3.Conexiones.Rows(0).Cells(0)
-        Form3.Conexiones.Rows(0).Selected = True
         Dialogs.Answer = DialogResult.Yes
+        Clic(Form3.Conexiones, 1)
         Form3.Button1.PerformClick()
         Check(Dialogs.Shown("Borrar esta Conexión"), "delete asks first")
         Dim Quedan = Conex.MostrarConexiones()
         Same(1, Quedan.Rows.Count, "profiles left after delete")
-        Same("servidor2", Quedan.Rows(0)("DesIstan"), "the other profile stays")
+        Same("servidor1", Quedan.Rows(0)("DesIstan"), "the other profile stays")
+        Clic(Form3.Conexiones, 0)
+        Form3.Button1.PerformClick()
+        Same(0, Conex.MostrarConexiones().Rows.Count, "profiles left after deleting the last one")
+        Same(0, Form3.Conexiones.Rows.Count, "rows listed after deleting the last one")
         Form3.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A click of the left button on the first cell of a grid's row, through the grid's own mouse events.
+    ''' </summary>
+    Sub Clic(Grid As DataGridView, Fila As Integer)
+        Dim Celda = Grid.GetCellDisplayRectangle(0, Fila, False)
+        Dim Raton As New MouseEventArgs(MouseButtons.Left, 1, Celda.X + 5, Celda.Y + 5, 0)
+        MainWindowTests.Evento(Grid, "OnMouseDown", Raton)
+        MainWindowTests.Evento(Grid, "OnMouseUp", Raton)
     End Sub
 End Module

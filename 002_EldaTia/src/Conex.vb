@@ -237,8 +237,8 @@ Module Conex
 
     Sub GuardarTablaEnTxT(ByRef DataTable As DataTable)
         Try
-            ' An empty table writes nothing, so the file keeps its earlier contents when the last
-            ' remaining profile is removed.
+            ' An empty table leaves the header alone in the file, as CrearDirectorioConexiones
+            ' writes it, so the last remaining profile can be removed too.
             If DataTable.Rows.Count > 0 Then
                 Using writer As New StreamWriter(Dir_ConexApp)
                     ' Columns are written in table order. The header order therefore decides the
@@ -262,6 +262,9 @@ Module Conex
                     Next
                     writer.Write(Encriptacion.Encriptar(DataTable.Rows(DataTable.Rows.Count - 1)(DataTable.Columns.Count - 1).ToString()))
                 End Using
+            Else
+                File.Delete(Dir_ConexApp)
+                CrearDirectorioConexiones()
             End If
         Catch ex As Exception
             Dim msg As String

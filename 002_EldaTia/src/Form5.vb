@@ -30,9 +30,9 @@ Public Class Form5
         ' This applies to every request made through ServicePointManager in the process. The body
         ' is sent without first waiting for a 100-Continue reply.
         System.Net.ServicePointManager.Expect100Continue = False 'Envio Emails por Microsoft
-        ' DoWork runs EjecutarMultiTareas on the worker thread, and that code writes to DataMail,
-        ' RichTextBox1 and the buttons directly. This turns off the cross-thread check that would
-        ' otherwise throw InvalidOperationException when a debugger is attached.
+        ' DoWork runs EjecutarMultiTareas on the worker thread, which reads DataMail's cells there
+        ' and writes to DataMail, RichTextBox1 and the buttons through Invoke. This turns off the
+        ' cross-thread check that the reads would otherwise trip when a debugger is attached.
         Form.CheckForIllegalCrossThreadCalls = False 'Todo objeto es modificable ya que el proceso corre en background
         RichTextBox1.Visible = False
 

@@ -63,7 +63,8 @@ Module ServiceTests
 
     Sub TestDailyReportMakesPdfThroughLibraryAndMailPartReachesListener()
         Erp.Preparar()
-        Ajustes(Plantilla(), "")
+        Dim Reporte = Plantilla()
+        Ajustes(Reporte, "")
         Dim Ayer = Format(Now.AddDays(-1), "yyyy-MM-dd")
         Dim Pdf = ServicioEldaTia.My.MyProject.Application.Info.DirectoryPath & "\DocReport\Ventas-" & Ayer & ".pdf"
         ' V1 below SACONF IdVersion 9000602 with the first connection string, V2 from there with the second.
@@ -75,7 +76,7 @@ Module ServiceTests
                                ". . . Probando conexión a internet . . ." & vbNewLine & ". . . Sin conexión a internet para enviar email . . ."), Caso.Item2 & ": " & Log)
             Dim Texto = IO.File.ReadAllText(Pdf)
             Check(Texto.Contains("(PrnReports_" & Caso.Item2 & ".dll ImprimirRPT, device PDF)") And Texto.Contains("(Connection: ) Tj" & vbLf & "(" & Caso.Item3 & ")") And
-                  Texto.Contains("(Report: ) Tj" & vbLf & "(" & Plantilla() & ")"), "library, connection and report: " & Texto)
+                  Texto.Contains("(Report: ) Tj" & vbLf & "(" & Reporte & ")"), "library, connection and report: " & Texto)
             Check(Texto.Contains("(:FECHAINI = '" & Ayer & " 00:00:00')") And Texto.Contains("(:FECHAFIN = '" & Format(Now, "yyyy-MM-dd") & " 23:59:59')"), "yesterday's start and today's end: " & Texto)
         Next
 

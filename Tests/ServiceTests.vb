@@ -32,13 +32,19 @@ Module ServiceTests
 
     ''' <summary>
     ''' Runs the service's daily task at the second HoraEnvReport names and returns its log text.
+    ''' Saltado: the timer ticks a second before that second and a second after it, as a drifting timer may.
     ''' </summary>
-    Function Correr() As String
+    Function Correr(Optional Saltado As Boolean = False) As String
         Threading.Thread.Sleep(1000 - Now.Millisecond)
-        ServicioEldaTia.My.MySettings.Default("HoraEnvReport") = Format(Now, "HH:mm:ss")
+        ServicioEldaTia.My.MySettings.Default("HoraEnvReport") = Format(Now.AddSeconds(If(Saltado, 1, 0)), "HH:mm:ss")
         Dim Log = CarpetaLog & "LogService_" & Format(Now, "dd-MM-yyyy_hh") & ".txt"
         If IO.File.Exists(Log) Then IO.File.Delete(Log)
-        Call New ServicioEldaTia.Service1().EjecutoAccion()
+        Dim S As New ServicioEldaTia.Service1()
+        If Saltado Then
+            S.EjecutoAccion()
+            Threading.Thread.Sleep(2000)
+        End If
+        S.EjecutoAccion()
         Check(IO.File.Exists(Log), "log written at the set second")
         Return IO.File.ReadAllText(Log)
     End Function
@@ -106,6 +112,7 @@ Module ServiceTests
         Erp.Preparar()
         Ajustes("/no/existe/Ventas.rpt", "")
         Check(Correr().Contains(" . . . Creando Reporte 1 . . . " & vbNewLine & " . . . La ruta del reporte 1 no es valida . . . "), "missing report file")
+        Check(Correr(Saltado:=True).Contains(" . . . La ruta del reporte 1 no es valida . . . "), "a skipped send second runs at the next tick")
         Ajustes("", "")
         Check(Correr().Contains(" . . . Comprobando rutas de reportes . . . " & vbNewLine & "Error ejecutando tarea" & vbNewLine & "No existen rutas validas para reportes"), "empty report paths")
         Ajustes(Plantilla(), "")

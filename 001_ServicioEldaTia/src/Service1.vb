@@ -6,12 +6,15 @@ Public Class Service1
     Inherits System.ServiceProcess.ServiceBase
 
     ''' <summary>
-    ''' A one-second tick, so the send time below is matched to the exact second.
+    ''' A one-second tick, so the send time below is met within a second.
     ''' </summary>
     Public T As New Timer
     Dim ErrorLog As String
+    ' The second of the previous tick, set again whenever the timer starts.
+    Dim HoraAnt As DateTime
 
     Protected Overrides Sub OnStart(ByVal args() As String)
+        HoraAnt = CDate(Format(Now, "HH:mm:ss"))
         T = New Timer
         AddHandler T.Elapsed, AddressOf EjecutoAccion
         T.Interval = 1000
@@ -22,11 +25,15 @@ Public Class Service1
         Try
             Dim S_Conexion, S_ErrorReport As String
             ' Both sides are parsed from time-only text, so only the time of day is compared.
-            ' HoraEnvReport "07:00:00" fires only on a tick that lands at 07:00:00.
+            ' The ticks drift later and now and then skip a second, so HoraEnvReport "07:00:00"
+            ' fires once, on the tick at 07:00:00 or the first one after it, when the tick before
+            ' came earlier (across midnight too).
             Dim dtmHoraEnvio As DateTime = CDate(Format(Now, "HH:mm:ss"))
             Dim HoraEnvio As DateTime = CDate(My.Settings.HoraEnvReport)
+            Dim Llego As Boolean = If(HoraAnt <= dtmHoraEnvio, HoraAnt < HoraEnvio And HoraEnvio <= dtmHoraEnvio, HoraAnt < HoraEnvio Or HoraEnvio <= dtmHoraEnvio)
+            HoraAnt = dtmHoraEnvio
 
-            If dtmHoraEnvio = HoraEnvio Then
+            If Llego Then
                 S_Conexion = ""
                 S_ErrorReport = ""
 
@@ -185,6 +192,7 @@ Public Class Service1
     End Sub
 
     Protected Overrides Sub OnContinue()
+        HoraAnt = CDate(Format(Now, "HH:mm:ss"))
         T.Start()
     End Sub
 

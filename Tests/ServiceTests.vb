@@ -165,6 +165,15 @@ Module ServiceTests
     Sub TestForm12InstallsStartsAndStopsServiceThroughCmd()
         Erp.Preparar()
         Form12.Show()
+        ' A command window that does not start (a declined elevation prompt; here no cmd.exe on PATH) is told, and the screen stays.
+        Dim Ruta = Environment.GetEnvironmentVariable("PATH")
+        Environment.SetEnvironmentVariable("PATH", "/usr/bin:/bin")
+        Try
+            Form12.Button1.PerformClick()
+        Finally
+            Environment.SetEnvironmentVariable("PATH", Ruta)
+        End Try
+        Check(Dialogs.Shown("Error al instalar servicio") And Not ServicioVivo(), "failed start shown: " & String.Join(" | ", Dialogs.Messages))
         Try
             Form12.Button1.PerformClick()
             Check(ServicioVivo(), "service runs after install")

@@ -28,10 +28,15 @@ Public Class Form12
                 ' exit closes the /k window, which lets WaitForExit return.
                 .StartInfo.Arguments = "/k CD\ & CD Windows\Microsoft.NET\Framework\v4.0.30319 & installutil """ + NameOfExe + """ & net start " + servicename + " & exit"
 
-                me1.Start()
-                ' This blocks the UI thread until the elevated prompt closes, so the status shown
-                ' afterwards reflects the finished commands.
-                me1.WaitForExit()
+                Try
+                    me1.Start()
+                    ' This blocks the UI thread until the elevated prompt closes, so the status shown
+                    ' afterwards reflects the finished commands.
+                    me1.WaitForExit()
+                Catch ex As ComponentModel.Win32Exception
+                    ' A declined elevation prompt starts no command window; the user is told so.
+                    MessageBox.Show(ex.Message, "Error al instalar servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
                 me1.Close()
             End With
         End Using
@@ -49,8 +54,12 @@ Public Class Form12
                 ' still running.
                 .StartInfo.Arguments = "/k CD\ & net stop " + servicename + " & CD Windows\Microsoft.NET\Framework\v4.0.30319 & installutil -u """ + NameOfExe + """ & exit"
 
-                me2.Start()
-                me2.WaitForExit()
+                Try
+                    me2.Start()
+                    me2.WaitForExit()
+                Catch ex As ComponentModel.Win32Exception
+                    MessageBox.Show(ex.Message, "Error al desinstalar servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
                 me2.Close()
             End With
         End Using
@@ -66,8 +75,12 @@ Public Class Form12
                 .StartInfo.FileName = "cmd.exe"
                 .StartInfo.Arguments = "/k CD\ & net stop " + servicename + " & exit"
 
-                me4.Start()
-                me4.WaitForExit()
+                Try
+                    me4.Start()
+                    me4.WaitForExit()
+                Catch ex As ComponentModel.Win32Exception
+                    MessageBox.Show(ex.Message, "Error al detener servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
                 me4.Close()
             End With
         End Using
@@ -83,8 +96,12 @@ Public Class Form12
                 .StartInfo.FileName = "cmd.exe"
                 .StartInfo.Arguments = "/k CD\ & net start " + servicename + " & exit"
 
-                me3.Start()
-                me3.WaitForExit()
+                Try
+                    me3.Start()
+                    me3.WaitForExit()
+                Catch ex As ComponentModel.Win32Exception
+                    MessageBox.Show(ex.Message, "Error al iniciar servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
                 me3.Close()
             End With
         End Using
@@ -95,8 +112,9 @@ Public Class Form12
             Dim estado As String = ""
             ' If no ELDATIA service is installed, reading Status throws. The Catch below then
             ' shows that message in red.
-            Dim service As New ServiceController("ELDATIA")
-            estado = service.Status.ToString()
+            Using service As New ServiceController("ELDATIA")
+                estado = service.Status.ToString()
+            End Using
             ' This compares against ServiceControllerStatus names as text, so the strings must
             ' match the enum names exactly.
             If estado = "Running" Then

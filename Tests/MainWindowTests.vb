@@ -113,6 +113,14 @@ Module MainWindowTests
         Form5.DateTimePicker1.Value = Hoy.AddDays(-20)
         Enter(Form5.DateTimePicker1)
         Same("00002,00001", Lista(), "date range narrows")
+
+        ' An invoice of the sales module, partly paid at issue and with both withholdings: each of its rows has its own amount.
+        Erp.Ejecutar("INSERT INTO SAFACT (CodClie,NumeroD,TipoFac,FechaE,MtoTotal,NroUnico,FromTran,CancelE,CancelC,CancelT,CancelA,CancelG,CancelI,RetenIVA) " &
+                     "VALUES ('C001','F0001','A',@p0,100,5,1,30,10,0,0,0,3,12)", Hoy.AddDays(-1))
+        Form5.TextBox1.Text = "F0001"
+        Enter(Form5.TextBox1)
+        Same("FAC 100,PAG 40,RetIVA 12,RetISLR 3", String.Join(",", Form5.DataList.Rows.Cast(Of DataGridViewRow)().OrderByDescending(Function(r) CDec(r.Cells("MtoTotal").Value)).
+             Select(Function(r) r.Cells("TipoDoc").Value & " " & CInt(r.Cells("MtoTotal").Value))), "invoice, payment and withholding amounts")
     End Sub
 
     Sub TestListRefreshesKeepConnectionsOpenSteady()

@@ -89,7 +89,7 @@ Module Ventas
 				 'PAGO FACTURA ' + A.NumeroD AS Document,
 				 A.CodClie,C.Descrip DesClie,
                  A.FechaE,
-                 CAST(A.MtoTotal AS DECIMAL(28,4)) AS MtoTotal,
+                 CAST(A.CancelE+A.CancelC+A.CancelT+A.CancelA+A.CancelG AS DECIMAL(28,4)) AS MtoTotal,
 				 A.NroUnico,
                  '' TipoFac,
                  '41' AS TipoCxc,C.Email				 
@@ -102,7 +102,7 @@ Module Ventas
 				 'RET. IVA DOC.: ' + A.NumeroD AS Document,
 				 A.CodClie,C.Descrip DesClie,
                  A.FechaE,
-                 CAST(A.MtoTotal AS DECIMAL(28,4)) AS MtoTotal,
+                 CAST(A.RetenIVA AS DECIMAL(28,4)) AS MtoTotal,
 				 A.NroUnico,
                  '' TipoFac,
                  '81' AS TipoCxc,C.Email				 
@@ -115,7 +115,7 @@ Module Ventas
 				 'RET. IMPUESTO.: ' + A.NumeroD AS Document,
 				 A.CodClie,C.Descrip DesClie,
                  A.FechaE,
-                 CAST(A.MtoTotal AS DECIMAL(28,4)) AS MtoTotal,
+                 CAST(A.CancelI AS DECIMAL(28,4)) AS MtoTotal,
 				 A.NroUnico,
                  '' TipoFac,
                  '31' AS TipoCxc,C.Email

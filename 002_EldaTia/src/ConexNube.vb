@@ -73,6 +73,10 @@ Module ConexNube
             ' The bar is hidden here so a failed lookup does not leave it on screen.
             Form2.ProgressBar2.Visible = False
             Return Nothing
+        Finally
+            If cnnMysql.State = ConnectionState.Open Then
+                cnnMysql.Close() 'Se cierra la conexión
+            End If
         End Try
     End Function
 

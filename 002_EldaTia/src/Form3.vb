@@ -86,9 +86,10 @@ Public Class Form3
         End If
     End Sub
 
+    Private Shared ReadOnly FuenteCelda As New Font("Microsoft Sans Serif", 8, FontStyle.Regular)
     Private Sub Conexiones_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles Conexiones.CellFormatting
-        ' This per-cell font of 8 points replaces the designer's 8.25-point cell styles.
-        e.CellStyle.Font = New Font("Microsoft Sans Serif", 8, FontStyle.Regular)
+        ' This font of 8 points, one for every cell, replaces the designer's 8.25-point cell styles.
+        e.CellStyle.Font = FuenteCelda
     End Sub
 
 End Class

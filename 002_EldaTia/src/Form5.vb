@@ -748,7 +748,7 @@ Public Class Form5
         If RichTextBox1.Text <> "" Then
             Dim ruta As String = RutaLogTareas 'Ruta en donde se guardara el Archivo
             My.Computer.FileSystem.CreateDirectory(ruta) 'Crear carpeta en caso de que no exista
-            Dim Nom_Arch As String = "Ult_Tarea_" & Format(Now(), "dd-MM-yyyy_hh-mm-ss") & ".txt" ' nombre del Archivo txt
+            Dim Nom_Arch As String = "Ult_Tarea_" & Format(Now(), "dd-MM-yyyy_HH-mm-ss") & ".txt" ' nombre del Archivo txt
             ' RutaLogTareas must end with a path separator, since the file name is appended
             ' directly.
             Dim RutaA As String = ruta & Nom_Arch 'Ruta y nombre del Archivo

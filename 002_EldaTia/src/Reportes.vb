@@ -218,6 +218,10 @@ WITH ENCRYPTION
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al ver configuracion reportes Saint", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            If cnn.State = ConnectionState.Open Then
+                cnn.Close()
+            End If
         End Try
     End Function
 

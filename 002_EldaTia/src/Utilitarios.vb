@@ -94,9 +94,9 @@ Module Utilitarios
             'No lo dejamos introducir 
             e.Handled = True
         End If
-        ' The limit is checked after the filter above and overrides it, so once it is reached even
-        ' control keys are rejected.
-        If PosPunto > 4 Then
+        ' The limit is checked after the filter above and overrides it, so once it is reached only
+        ' control keys such as Backspace pass.
+        If PosPunto > 4 And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
     End Sub
@@ -131,12 +131,12 @@ Module Utilitarios
             'No lo dejamos introducir 
             e.Handled = True
         End If
-        If PosPunto > 4 Then
+        If PosPunto > 4 And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
         ' A "%" that is last gives 1; any character after it, as in "50%5" giving 2, makes every
-        ' later key rejected.
-        If PosPorc > 1 Then
+        ' later key but the control keys rejected.
+        If PosPorc > 1 And Not Char.IsControl(e.KeyChar) Then
             e.Handled = True
         End If
     End Sub
@@ -160,7 +160,7 @@ Module Utilitarios
                 ' RawFormat keeps the original encoding. Any failure while saving is caught below,
                 ' so callers get Nothing and not an exception.
                 ImagenD.Save(Ms, ImagenD.RawFormat)
-                Imagen = Ms.GetBuffer
+                Imagen = Ms.ToArray
             Else
                 Imagen = Nothing
             End If
@@ -176,8 +176,7 @@ Module Utilitarios
         Else
             Dim IndexAnt As Integer = 0
             For Each Fila As DataGridViewRow In DataGrid.Rows
-                ' A cell whose Value is Nothing makes ToString throw.
-                If Fila.Cells(0).Value.ToString = Valor1 Then
+                If Convert.ToString(Fila.Cells(0).Value) = Valor1 Then
                     IndexAnt = Fila.Index
                     Fila.Selected = True
                 End If

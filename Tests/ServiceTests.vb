@@ -37,7 +37,7 @@ Module ServiceTests
     Function Correr(Optional Saltado As Boolean = False) As String
         Threading.Thread.Sleep(1000 - Now.Millisecond)
         ServicioEldaTia.My.MySettings.Default("HoraEnvReport") = Format(Now.AddSeconds(If(Saltado, 1, 0)), "HH:mm:ss")
-        Dim Log = CarpetaLog & "LogService_" & Format(Now, "dd-MM-yyyy_hh") & ".txt"
+        Dim Log = CarpetaLog & "LogService_" & Format(Now, "dd-MM-yyyy_HH") & ".txt"
         If IO.File.Exists(Log) Then IO.File.Delete(Log)
         Dim S As New ServicioEldaTia.Service1()
         If Saltado Then

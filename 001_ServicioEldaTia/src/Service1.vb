@@ -210,9 +210,9 @@ Public Class Service1
         If ErrorLog <> "" Then
             Dim RootDirectory As String = My.Application.Info.DirectoryPath & "\LogError\"
             My.Computer.FileSystem.CreateDirectory(RootDirectory)
-            ' "hh" is the 12-hour clock, and StreamWriter(path) overwrites. A later write in the
-            ' same hour, or twelve hours apart on the same day, replaces the earlier file.
-            Dim FileName As String = "LogService_" & Format(Now, "dd-MM-yyyy_hh") & ".txt"
+            ' "HH" is the 24-hour clock, and StreamWriter(path) overwrites. A later write in the
+            ' same hour of the same day replaces the earlier file.
+            Dim FileName As String = "LogService_" & Format(Now, "dd-MM-yyyy_HH") & ".txt"
             Dim FileRoot As String = RootDirectory & FileName
             Dim loginfo As New System.IO.StreamWriter(FileRoot)
 

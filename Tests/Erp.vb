@@ -42,7 +42,7 @@ Module Erp
     End Sub
 
     ''' <summary>
-    ''' The ERP rows every job reads: one SACONF row (V1 side of the report library, mail through
+    ''' The ERP rows every test reads: one SACONF row (V1 side of the report library, mail through
     ''' the SMTP listener on localhost:2525) and one level.
     ''' </summary>
     Sub DatosBase()

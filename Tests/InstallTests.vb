@@ -1,6 +1,5 @@
 ''' <summary>
-''' Jobs 3, 1 and 2: installation from Form2, the start at Form1 and the log in, against the SQL
-''' Server stand-in.
+''' Installation from Form2, the start at Form1 and the log in, against the SQL Server stand-in.
 ''' </summary>
 Module InstallTests
     Function Objetos(Consulta As String) As String
@@ -40,7 +39,7 @@ Module InstallTests
 End Module
 
 ''' <summary>
-''' Jobs 1 and 2: the start at Form1 and the log in.
+''' The start at Form1 and the log in.
 ''' </summary>
 Module StartTests
     Sub TestStartTakesProfileAndUpdatesOlderVersion()

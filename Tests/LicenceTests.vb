@@ -1,6 +1,6 @@
 ''' <summary>
-''' Jobs 5 and 6: the licence screen and the licence gate of the main window. The local records
-''' written here are expired ones: nothing here passes the gate.
+''' The licence screen and the licence gate of the main window. The local records written here
+''' are expired ones: nothing here passes the gate.
 ''' </summary>
 Module LicenceTests
     ''' <summary>

@@ -1,9 +1,9 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 7 to 15 and 17: the main window and the forms it opens. The licence gate stays closed
-''' here (no licence record), so each test switches Form5's buttons on itself (Activar). The sends
-''' end at the code's own internet check; their mail part is run behind it with the same arguments.
+''' The main window and the forms it opens. The licence gate stays closed here (no licence
+''' record), so each test switches Form5's buttons on itself (Activar). The sends end at the code's
+''' own internet check; their mail part is run behind it with the same arguments.
 ''' </summary>
 Module MainWindowTests
     ReadOnly Hoy As Date = Today

@@ -1,7 +1,7 @@
 Imports EldaTia
 
 ''' <summary>
-''' Job 4: saved connections, through Form2's fields, Conex and Form3. Needs no database.
+''' Saved connections, through Form2's fields, Conex and Form3. Needs no database.
 ''' </summary>
 Module ProfileTests
     Sub LlenarForm2(Instancia As String, Empresa As String)

@@ -1,8 +1,8 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 18, 19, 20 and 16: the service in-process and under mono-service, its installer, and
-''' Form12. The service's settings are set in memory through its settings object.
+''' The service in-process and under mono-service, its installer, and Form12. The service's
+''' settings are set in memory through its settings object.
 ''' </summary>
 Module ServiceTests
     ' The service's own log folder (Service1.GuardarLog), a literal name under Mono.

@@ -55,9 +55,7 @@ Module Conex
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al Crear Base de Datos ELDATIA", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al Crear Base de Datos ELDATIA", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
                 cnn.Close()
@@ -94,9 +92,7 @@ Module Conex
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al Crear Tabla de parametros", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al Crear Tabla de parametros", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
                 cnn.Close()
@@ -125,11 +121,8 @@ Module Conex
                 DesConexApp.Close()
             End If
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al crear directorio de conexiones", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al crear directorio de conexiones", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
-        Cadena = "|"
     End Sub
 
     Sub ModificarStatus()
@@ -151,9 +144,7 @@ Module Conex
             Next
             GuardarTablaEnTxT(DataTable)
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al modificar Status de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al modificar Status de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -177,9 +168,7 @@ Module Conex
             Next
             GuardarTablaEnTxT(DataTable)
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al cambiar status conexion", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al cambiar status conexion", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -229,9 +218,7 @@ Module Conex
             End If
             GuardarTablaEnTxT(DataTable)
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al insertar registro de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al insertar registro de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -267,9 +254,7 @@ Module Conex
                 CrearDirectorioConexiones()
             End If
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al guardar Tabla en TxT_Conex", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al guardar Tabla en TxT_Conex", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -286,9 +271,7 @@ Module Conex
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al guardar versión", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al guardar versión", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
                 cnn.Close()
@@ -309,9 +292,7 @@ Module Conex
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al hacer reset versión", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al hacer reset versión", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
                 cnn.Close()
@@ -347,16 +328,14 @@ Module Conex
                     If i <= dataTable.Columns.Count - 1 Then
                         newRow(i) = Encriptacion.Desencriptar(filas(Fil).Split("|"c)(i))
                     Else
-                        Throw New Exception("El número de columnas en fila " & Fil + 0 & "es mayor que la cantidad de columnas en el encabezado.")
+                        Throw New Exception("El número de columnas en fila " & Fil & "es mayor que la cantidad de columnas en el encabezado.")
                     End If
                 Next
                 dataTable.Rows.Add(newRow)
             Next
             Return dataTable
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al mostrar conexiones", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al mostrar conexiones", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function
@@ -367,9 +346,7 @@ Module Conex
             dataView.RowFilter = "App='ELDATIA'"
             Return dataView.ToTable()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al mostrar conexiones APP", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al mostrar conexiones APP", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function
@@ -380,9 +357,7 @@ Module Conex
             dataView.RowFilter = "CadConex ='" & Replace(Cadena, "'", "''") & "' AND App='ELDATIA'"
             Return dataView.ToTable()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al mostrar conexión activa", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al mostrar conexión activa", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function
@@ -393,9 +368,7 @@ Module Conex
             dataView.RowFilter = "Status ='1' AND App='ELDATIA'"
             Return dataView.ToTable()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al mostrar conexión activa", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al mostrar conexión activa", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function
@@ -418,9 +391,7 @@ Module Conex
             Next
             GuardarTablaEnTxT(DataTable)
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al modificar Nombre de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al modificar Nombre de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -445,9 +416,7 @@ Module Conex
                 Next
             End If
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al eliminar registro de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al eliminar registro de conexión", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 
@@ -468,9 +437,7 @@ Module Conex
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al Crear Tabla de instalación", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al Crear Tabla de instalación", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
                 cnn.Close()
@@ -515,9 +482,7 @@ Module Conex
         Try
             cmd.ExecuteNonQuery()
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al Insertar Instalación", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al Insertar Instalación", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
                 cnn.Close()
@@ -543,9 +508,7 @@ Module Conex
             Return MayServ
 
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error comprobando nombre de servidor", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error comprobando nombre de servidor", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ' InsertarRegInstal turns this Nothing into an empty string before sending it.
             Return Nothing
         Finally
@@ -573,9 +536,7 @@ Module Conex
             End If
             Return Nothing
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error mostrando SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error mostrando SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
@@ -586,7 +547,7 @@ Module Conex
 
     Function VerCampoSaconf(ByRef Nombre_Campo As String) As String
         Conexion()
-        Dim MayServ As String = ""
+        Dim Valor As String = ""
         Dim SQUERY As String = "SELECT * FROM SACONF"
         Dim com As New SqlCommand(SQUERY, cnn)
         Try
@@ -594,13 +555,11 @@ Module Conex
             If reader.Read() Then
                 ' Only the first SACONF row is read. A NULL value in the field fails the cast, and
                 ' the method returns Nothing after showing the message.
-                MayServ = CType(reader(Nombre_Campo), String)
+                Valor = CType(reader(Nombre_Campo), String)
             End If
-            Return MayServ
+            Return Valor
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al consultar campo SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al consultar campo SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
@@ -677,9 +636,7 @@ Module Conex
             End If
             Return Nothing
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al ejecutar Query Mostrar DMXPARAM", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al ejecutar Query Mostrar DMXPARAM", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
@@ -733,9 +690,7 @@ Module Conex
             End If
             MsgBox("Imagen Guardada satisfactoriamente!!!", vbInformation)
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al modificar imagenes", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al modificar imagenes", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
                 cnn.Close()
@@ -775,9 +730,7 @@ Module Conex
 
 
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error al Mostrar estaciones", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error al Mostrar estaciones", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         Finally
             If cnn.State = System.Data.ConnectionState.Open Then
@@ -825,9 +778,7 @@ Module Conex
                     ' The string is kept only when a ELDATIA database exists on that server.
                     ' Otherwise Nothing is returned, and it also clears ConxSQL and the saved
                     ' setting below.
-                    If lector.Read Then
-                        CadCon = CadCon
-                    Else
+                    If Not lector.Read Then
                         CadCon = Nothing
                     End If
                     cnn.Close()
@@ -849,9 +800,7 @@ Module Conex
             End If
             Return CadCon
         Catch ex As Exception
-            Dim msg As String
-            msg = ex.Message
-            MessageBox.Show(msg, "Error Actualizando Cadena Conex.dll", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show(ex.Message, "Error Actualizando Cadena Conex.dll", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
         End Try
     End Function

@@ -253,7 +253,7 @@ Public Class Form5
 
         For Each NomCol As DataGridViewColumn In DataList.Columns
             NomCol.ReadOnly = True
-            Select Case NomCol.Name.ToString
+            Select Case NomCol.Name
                 Case "TipoDoc", "NumeroD", "Descrip", "FechaE", "MtoTotal", "Email", "Sel"
                     NomCol.Visible = True
                 Case Else
@@ -281,9 +281,7 @@ Public Class Form5
     End Sub
     Public Sub CargarDataMail()
 
-        Dim TagT As DataTable
-        TagT = MostrarTAREAS()
-        DataMail.DataSource = TagT
+        DataMail.DataSource = MostrarTAREAS()
 
         'Formato encabezado DataMail
         DataMail.ColumnHeadersDefaultCellStyle.BackColor = Color.Azure
@@ -295,7 +293,7 @@ Public Class Form5
         DataMail.Columns.Item("Email").HeaderText = "Email"
 
         For Each NomCol As DataGridViewColumn In DataMail.Columns
-            Select Case NomCol.Name.ToString
+            Select Case NomCol.Name
                 Case "FechaT", "TipoDoc", "NumeroD", "Descrip", "Email", "Stat"
                     NomCol.Visible = True
                 Case Else
@@ -383,7 +381,7 @@ Public Class Form5
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         My.Computer.Audio.Play(My.Resources.Windows_Navigation_Start, AudioPlayMode.Background)
         BotonSel = "Ventas"
-        Label5.Text = If(BotonSel IsNot Nothing, BotonSel, "")
+        Label5.Text = BotonSel
         CheckBox1.Checked = False
         CargarTipoDocumentos()
         FiltrarDataListVentas()
@@ -581,7 +579,7 @@ Public Class Form5
 
     Private Sub TextBox1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles TextBox1.KeyPress
 
-        If Asc(e.KeyChar) = 13 Then 'Si presionaron enter
+        If Asc(e.KeyChar) = Keys.Enter Then 'Si presionaron enter
             ' Marking Enter as handled stops the single-line box from beeping.
             e.Handled = True
             FiltrarDataListVentas()
@@ -592,7 +590,7 @@ Public Class Form5
 
     Private Sub DateTimePicker1_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DateTimePicker1.KeyPress
 
-        If Asc(e.KeyChar) = 13 Then 'Si presionaron enter
+        If Asc(e.KeyChar) = Keys.Enter Then 'Si presionaron enter
             e.Handled = True
             FiltrarDataListVentas()
             DateTimePicker2.Focus()
@@ -602,7 +600,7 @@ Public Class Form5
 
     Private Sub DateTimePicker2_KeyPress(sender As Object, e As KeyPressEventArgs) Handles DateTimePicker2.KeyPress
 
-        If Asc(e.KeyChar) = 13 Then 'Si presionaron enter
+        If Asc(e.KeyChar) = Keys.Enter Then 'Si presionaron enter
             e.Handled = True
             FiltrarDataListVentas()
             DataList.Focus()
@@ -861,7 +859,7 @@ Public Class Form5
                 ' Empty entries, such as the one after a trailing ";", are skipped and not
                 ' numbered. "a.pdf;b.pdf;" lists "1. a.pdf" and "2. b.pdf".
                 For a = 0 To ArchAdj.LongCount - 1
-                    Dim NomArchivo As String = System.IO.Path.GetFileName(ArchAdj(a).ToArray)
+                    Dim NomArchivo As String = System.IO.Path.GetFileName(ArchAdj(a))
                     If NomArchivo <> "" Then
                         C = C + 1
                         NomArchAdj = NomArchAdj & vbCrLf & C & ". " & NomArchivo
@@ -890,7 +888,7 @@ Public Class Form5
         Dim ArIndex() As String = Split(CadeIndex, ";")
 
         For z = 0 To ArIndex.LongCount - 1
-            Dim FilaDG As String = ArIndex(z).ToArray 'Este string contiene los indices de los reportes a modificar
+            Dim FilaDG As String = ArIndex(z) 'Este string contiene los indices de los reportes a modificar
             If FilaDG <> "" Then
                 Dim CodTA As String = DataMail.Rows(CInt(FilaDG)).Cells("CodTarea").FormattedValue 'Codigo de tarea CodTarea  del DataMail
                 CambiarComentTarea(CodTA, Coment) ' Comentario
@@ -1098,7 +1096,7 @@ Public Class Form5
                                         LogStatusSync(Msj)
                                         Dim ArchE As String() = Split(ListPdf, ";")
                                         For I = 0 To ArchE.LongCount - 1
-                                            Dim ReportPDF As String = ArchE(I).ToArray
+                                            Dim ReportPDF As String = ArchE(I)
                                             If ReportPDF <> "" Then
                                                 File.Delete(ReportPDF)
                                             End If

@@ -27,10 +27,10 @@ Module Actualizaciones
                     ALTER TABLE SACONF ADD IMailBody VARCHAR(300);
                   END;"
 
-        Dim cmd2 As New SqlCommand(Sql, cnn)
+        Dim cmd As New SqlCommand(Sql, cnn)
         Try
 
-            cmd2.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Actualizar Tabla SACONF", MessageBoxButtons.OK, MessageBoxIcon.Error)

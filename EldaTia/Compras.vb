@@ -107,10 +107,10 @@ Module Compras
 				 LEFT JOIN SAPROV C WITH (NOLOCK) ON C.CodProv=A.CodProv
 				 WHERE TipoCom IN('S','L','J','K','M')"
 
-        Dim cmd2 As New SqlCommand(Sql, cnn)
+        Dim cmd As New SqlCommand(Sql, cnn)
         Try
 
-            cmd2.ExecuteNonQuery()
+            cmd.ExecuteNonQuery()
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Crear Vista CXP_Clientes", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -174,12 +174,11 @@ WHERE (1=1) " & CodProv_R & TipoDoc_R & NumeroD_R & Filtro_R & fecha_R & "
 ORDER BY FechaE desc")
 
             cmd.Connection = cnn
-            ' 1800 seconds is 30 minutes.
-            Dim timeoutForQuery As Integer = 1800
 
             With cmd
                 .CommandType = CommandType.Text
-                .CommandTimeout = timeoutForQuery
+                ' 1800 seconds is 30 minutes.
+                .CommandTimeout = 1800
 
                 ' Each parameter is added only when its clause is in the SQL text.
                 If CodProv_R <> "" Then .Parameters.AddWithValue("@CodProv", CodProv_F)

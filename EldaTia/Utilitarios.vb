@@ -103,12 +103,12 @@ Module Utilitarios
     Public Sub NumerosyDecimalPorc(ByVal CajaTexto As TextBox, ByVal e As System.Windows.Forms.KeyPressEventArgs)
         Dim PosPunto As Integer
         If InStr(1, CajaTexto.Text, ".") > 0 Then
-            ' Same reverse count as the dot: the number of characters after the first "%" plus
-            ' one.
             PosPunto = InStrRev(StrReverse(CajaTexto.Text), ".")
         End If
         Dim PosPorc As Integer
         If InStr(1, CajaTexto.Text, "%") > 0 Then
+            ' Same reverse count as the dot: the number of characters after the first "%" plus
+            ' one.
             PosPorc = InStrRev(StrReverse(CajaTexto.Text), "%")
         End If
         'Si el carácter pulsado es un número
@@ -274,19 +274,16 @@ Module Utilitarios
         Return Nothing
     End Function
     Public Sub TiempoQuerySQL()
-        Dim time As Integer
-        time = 1800
         With Conex.cmd
             .CommandType = CommandType.Text
             ' CommandTimeout is in seconds: 1800 is 30 minutes.
-            .CommandTimeout = time
+            .CommandTimeout = 1800
         End With
     End Sub
     Public Sub ApagPrendTextBox(ByRef Form As Form, ByVal ApagPrend As Boolean)
-        Dim MyForm As Form = Form
         ' Only three levels are searched: the form, its containers and their children; deeper
         ' controls are left as they are.
-        For Each Ctrl As Control In MyForm.Controls
+        For Each Ctrl As Control In Form.Controls
             If TypeOf Ctrl Is TextBox Then
                 ' True enables the control and False disables it.
                 Ctrl.Enabled = ApagPrend
@@ -304,8 +301,7 @@ Module Utilitarios
         Next
     End Sub
     Public Sub ApagPrendComboBox(ByRef Form As Form, ByVal ApagPrend As Boolean)
-        Dim MyForm As Form = Form
-        For Each Ctrl As Control In MyForm.Controls
+        For Each Ctrl As Control In Form.Controls
             If TypeOf Ctrl Is ComboBox Then
                 Ctrl.Enabled = ApagPrend
             End If
@@ -322,8 +318,7 @@ Module Utilitarios
         Next
     End Sub
     Public Sub ApagPrendDateTimePicker(ByRef Form As Form, ByVal ApagPrend As Boolean)
-        Dim MyForm As Form = Form
-        For Each Ctrl As Control In MyForm.Controls
+        For Each Ctrl As Control In Form.Controls
             If TypeOf Ctrl Is DateTimePicker Then
                 Ctrl.Enabled = ApagPrend
             End If
@@ -340,8 +335,7 @@ Module Utilitarios
         Next
     End Sub
     Public Sub ApagPrendCheckBox(ByRef Form As Form, ByVal ApagPrend As Boolean)
-        Dim MyForm As Form = Form
-        For Each Ctrl As Control In MyForm.Controls
+        For Each Ctrl As Control In Form.Controls
             If TypeOf Ctrl Is CheckBox Then
                 Ctrl.Enabled = ApagPrend
             End If
@@ -358,8 +352,7 @@ Module Utilitarios
         Next
     End Sub
     Public Sub ApagPrendButton(ByRef Form As Form, ByVal ApagPrend As Boolean)
-        Dim MyForm As Form = Form
-        For Each Ctrl As Control In MyForm.Controls
+        For Each Ctrl As Control In Form.Controls
             If TypeOf Ctrl Is Button Then
                 Ctrl.Enabled = ApagPrend
             End If
@@ -376,8 +369,7 @@ Module Utilitarios
         Next
     End Sub
     Public Sub ApagPrendControles(ByRef Form As Form, ByVal ApagPrend As Boolean)
-        Dim MyForm As Form = Form
-        For Each Ctrl As Control In MyForm.Controls
+        For Each Ctrl As Control In Form.Controls
             ' Only top-level controls are set; disabling a container also disables everything
             ' inside it.
             Ctrl.Enabled = ApagPrend
@@ -386,7 +378,6 @@ Module Utilitarios
     Public Function QuitarSaltosLinea(ByVal texto As String, ByVal caracterReemplazar As String) As String
         ' LF and CR are replaced separately, so a CRLF pair becomes two replacement strings: "a" &
         ' vbCrLf & "b" with " " gives "a  b".
-        Dim nuevoTexto As String = Replace(Replace(texto, vbLf, caracterReemplazar), vbCr, caracterReemplazar)
-        Return nuevoTexto
+        Return Replace(Replace(texto, vbLf, caracterReemplazar), vbCr, caracterReemplazar)
     End Function
 End Module

@@ -259,11 +259,10 @@ ORDER BY FechaE desc")
                 cmd.Parameters.AddWithValue("@FechaDesde", FechaDesde & " 00:00:00")
                 cmd.Parameters.AddWithValue("@FechaHasta", FechaHasta & " 23:59:59")
             End If
-            ' CommandTimeout is in seconds: 30 * 60 = 1800, which is 30 minutes.
-            Dim Timeout As Integer = 30 * 60
             With cmd
                 .CommandType = CommandType.Text
-                .CommandTimeout = Timeout
+                ' CommandTimeout is in seconds: 1800 is 30 minutes.
+                .CommandTimeout = 1800
             End With
             If cmd.ExecuteNonQuery Then
                 Using dt_CxC As New DataTable

@@ -20,8 +20,8 @@ Public Class Form12
         Dim servicename As String = "ELDATIA"
         Dim NameOfService As String = "ServicioEldaTia.exe"
         Dim NameOfExe As String = Application.StartupPath + "\" + NameOfService
-        Using me1 As Process = New Process()
-            With me1
+        Using Proceso As Process = New Process()
+            With Proceso
                 .StartInfo.Verb = "runas"
                 .StartInfo.FileName = "cmd.exe"
                 ' Commands are joined with &, so each runs even if the one before fails. The final
@@ -29,15 +29,15 @@ Public Class Form12
                 .StartInfo.Arguments = "/k CD\ & CD Windows\Microsoft.NET\Framework\v4.0.30319 & installutil """ + NameOfExe + """ & net start " + servicename + " & exit"
 
                 Try
-                    me1.Start()
+                    Proceso.Start()
                     ' This blocks the UI thread until the elevated prompt closes, so the status shown
                     ' afterwards reflects the finished commands.
-                    me1.WaitForExit()
+                    Proceso.WaitForExit()
                 Catch ex As ComponentModel.Win32Exception
                     ' A declined elevation prompt starts no command window; the user is told so.
                     MessageBox.Show(ex.Message, "Error al instalar servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
-                me1.Close()
+                Proceso.Close()
             End With
         End Using
         Call Estadoserv(Label2)
@@ -46,8 +46,8 @@ Public Class Form12
         Dim servicename As String = "ELDATIA"
         Dim NameOfService As String = "ServicioEldaTia.exe"
         Dim NameOfExe As String = Application.StartupPath + "\" + NameOfService
-        Using me2 As Process = New Process()
-            With me2
+        Using Proceso As Process = New Process()
+            With Proceso
                 .StartInfo.Verb = "runas"
                 .StartInfo.FileName = "cmd.exe"
                 ' The service is stopped before installutil -u runs, so it is not removed while
@@ -55,54 +55,50 @@ Public Class Form12
                 .StartInfo.Arguments = "/k CD\ & net stop " + servicename + " & CD Windows\Microsoft.NET\Framework\v4.0.30319 & installutil -u """ + NameOfExe + """ & exit"
 
                 Try
-                    me2.Start()
-                    me2.WaitForExit()
+                    Proceso.Start()
+                    Proceso.WaitForExit()
                 Catch ex As ComponentModel.Win32Exception
                     MessageBox.Show(ex.Message, "Error al desinstalar servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
-                me2.Close()
+                Proceso.Close()
             End With
         End Using
         Call Estadoserv(Label2)
     End Sub
     Sub DetenerServ()
         Dim servicename As String = "ELDATIA"
-        Dim NameOfService As String = "ServicioEldaTia.exe"
-        Dim NameOfExe As String = Application.StartupPath + "\" + NameOfService
-        Using me4 As Process = New Process()
-            With me4
+        Using Proceso As Process = New Process()
+            With Proceso
                 .StartInfo.Verb = "runas"
                 .StartInfo.FileName = "cmd.exe"
                 .StartInfo.Arguments = "/k CD\ & net stop " + servicename + " & exit"
 
                 Try
-                    me4.Start()
-                    me4.WaitForExit()
+                    Proceso.Start()
+                    Proceso.WaitForExit()
                 Catch ex As ComponentModel.Win32Exception
                     MessageBox.Show(ex.Message, "Error al detener servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
-                me4.Close()
+                Proceso.Close()
             End With
         End Using
         Call Estadoserv(Label2)
     End Sub
     Sub IniciarServ()
         Dim servicename As String = "ELDATIA"
-        Dim NameOfService As String = "ServicioEldaTia.exe"
-        Dim NameOfExe As String = Application.StartupPath + "\" + NameOfService
-        Using me3 As Process = New Process()
-            With me3
+        Using Proceso As Process = New Process()
+            With Proceso
                 .StartInfo.Verb = "runas"
                 .StartInfo.FileName = "cmd.exe"
                 .StartInfo.Arguments = "/k CD\ & net start " + servicename + " & exit"
 
                 Try
-                    me3.Start()
-                    me3.WaitForExit()
+                    Proceso.Start()
+                    Proceso.WaitForExit()
                 Catch ex As ComponentModel.Win32Exception
                     MessageBox.Show(ex.Message, "Error al iniciar servicio", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
-                me3.Close()
+                Proceso.Close()
             End With
         End Using
         Call Estadoserv(Label2)

@@ -89,7 +89,7 @@ Module Usuarios
 
     Public Function VerCampoUsuario(ByRef Cod_Usua As String, Campo As String) As String
         Conexion()
-        Dim Filtro As String = ""
+        Dim Valor As String = ""
         Dim sql_filtro As String = "SELECT 
                  A.*,B.CodNivl,B.Descrip DesNivl,C.Descrip DesVend,D.Descrip DesServ
                  FROM SSUSRS A 
@@ -104,9 +104,9 @@ Module Usuarios
         Try
             Dim read As SqlClient.SqlDataReader = cmd.ExecuteReader
             If read.Read() Then
-                Filtro = read.Item(Campo)
+                Valor = read.Item(Campo)
             End If
-            Return Filtro
+            Return Valor
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Error al Mostrar campo Usuarios", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return ""
@@ -146,7 +146,7 @@ Module Usuarios
         End Try
     End Function
     Function ConsultarUsuario(ByRef Usuario As String, Clave As String) As String
-        Dim clave_comp As String = ""
+        Dim Descrip As String = ""
         Dim result As Integer
         Dim dt As DataTable = MostrarUsuarios(Usuario, "")
         Dim Val1 As String
@@ -161,7 +161,7 @@ Module Usuarios
         Dim Val10 As String
 
         If dt.Rows.Count > 0 Then
-            clave_comp = dt.Rows(0).Item("Descrip").ToString
+            Descrip = dt.Rows(0).Item("Descrip").ToString
             NivelUser = dt.Rows(0).Item("CodNivl").ToString
             Val1 = dt.Rows(0).Item("SData3").ToString.Substring(174, 1)
             Val2 = dt.Rows(0).Item("SData1").ToString.Substring(32, 1)
@@ -175,7 +175,7 @@ Module Usuarios
             Val10 = dt.Rows(0).Item("SData3").ToString.Substring(52, 1)
 
             If Replace(Val1 & Val2 & Val3 & Val4 & Val5 & Val6 & Val7 & Val8 & Val9 & Val10, " ", "") = Clave Then
-                My.Settings.DesUsua = clave_comp
+                My.Settings.DesUsua = Descrip
                 My.Settings.CodUsua = Usuario
                 My.Settings.CodNivl = NivelUser
                 My.Settings.DesNivl = dt.Rows(0).Item("DesNivl").ToString

@@ -10,8 +10,7 @@ Module Reportes
 
             ' Comprobar validez de la dll
             Dim vret As String
-            Dim sCampo As String = "IdVersion"
-            vret = Conex.VerCampoSaconf(sCampo)
+            vret = Conex.VerCampoSaconf("IdVersion")
             Dim strVectConex As String = Conex.MostrarConexEstatus1()
             ' The status is pipe-separated. On success it holds the two connection strings; on
             ' "Error" the second piece is the message.

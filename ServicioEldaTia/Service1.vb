@@ -241,7 +241,7 @@ Public Class Service1
             ' three days later.
             If DateDiff(DateInterval.Day, ArchivoFecha, fechaInfo) >= 3 Then
                 ' Only LogService_*.txt files are removed. Anything else in the folder is kept.
-                If NombreArchivos Like "*" & "LogService_" & "*" And NombreArchivos Like "*" & ".txt" & "*" Then
+                If NombreArchivos Like "*LogService_*" And NombreArchivos Like "*.txt*" Then
                     System.IO.File.Delete(NombreArchivos)
                 End If
             End If

@@ -140,6 +140,6 @@ Module Instalacion
     End Sub
     Public Sub CrearDirectorios()
         CrearDirectorioConexiones()
-        CrearDierctDllReport()
+        CrearDirectDllReport()
     End Sub
 End Module

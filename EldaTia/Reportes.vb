@@ -18,7 +18,7 @@ Module Reportes
 
     ''' <summary>
     ''' All three declarations bind to fixed paths under C:\SOLDANEX, so the files must exist there
-    ''' before the first call; CrearDierctDllReport copies them.
+    ''' before the first call; CrearDirectDllReport copies them.
     ''' </summary>
     Public Declare Function ImprimirRPT_V1 Lib "C:\SOLDANEX\PrnReports_V1.dll" Alias "ImprimirRPT" (ByVal sConecction As String,
                                                                          ByVal sTypeRep As String,
@@ -107,7 +107,7 @@ Module Reportes
     ''' Declare statements use. An existing copy is never overwritten, so a newer library beside the
     ''' executable is not used while the old copy remains.
     ''' </summary>
-    Public Sub CrearDierctDllReport()
+    Public Sub CrearDirectDllReport()
         ' CreateDirectory does nothing when the folder already exists.
         My.Computer.FileSystem.CreateDirectory(RutReportMail)
         Dim Ruta1 As String = Application.StartupPath & "\PrnReports_V1.dll"

@@ -139,12 +139,12 @@ Module Tareas
     ''' Codes 1 to 4 have labels; any other value is still stored, but the message ends without a
     ''' label.
     ''' </summary>
-    Public Function CambiarStatusTarea(ByRef CodTerea_F As String, ByVal Estatus_F As String) As String
+    Public Function CambiarStatusTarea(ByRef CodTarea_F As String, ByVal Estatus_F As String) As String
         Conexion()
         Dim Sql = "UPDATE DOCTAREAS SET Estatus=@Estatus,FechaT=GETDATE() WHERE CodTarea=@CodTarea;"
         Dim cmd As New SqlClient.SqlCommand(Sql, cnn)
         cmd.Parameters.AddWithValue("@Estatus", Estatus_F)
-        cmd.Parameters.AddWithValue("@CodTarea", CodTerea_F)
+        cmd.Parameters.AddWithValue("@CodTarea", CodTarea_F)
         Try
             cmd.ExecuteNonQuery()
             Dim EstatusT As String = ""
@@ -166,12 +166,12 @@ Module Tareas
     ''' Returns Nothing on success and the error text otherwise. A Nothing comment is stored as an
     ''' empty string.
     ''' </summary>
-    Public Function CambiarComentTarea(ByRef CodTerea_F As String, ByVal Comentario_F As String) As String
+    Public Function CambiarComentTarea(ByRef CodTarea_F As String, ByVal Comentario_F As String) As String
         Conexion()
         Dim Sql = "UPDATE DOCTAREAS SET Coment=@Coment WHERE CodTarea=@CodTarea;"
         Dim cmd As New SqlClient.SqlCommand(Sql, cnn)
         cmd.Parameters.AddWithValue("@Coment", If(Comentario_F, ""))
-        cmd.Parameters.AddWithValue("@CodTarea", CodTerea_F)
+        cmd.Parameters.AddWithValue("@CodTarea", CodTarea_F)
         Try
             cmd.ExecuteNonQuery()
             Return Nothing

@@ -161,7 +161,7 @@ Public Class Service1
             End If
 
             Mi_Cuerpo &= vbNewLine
-            Dim NombreArhico As String = ""
+            Dim NombreArchivo As String = ""
             Dim IndexRuta As Integer = 0
 
             If RutasAdjuntos <> "" Then
@@ -169,11 +169,11 @@ Public Class Service1
                     Dim Nomarch = IO.Path.GetFileName(vRuta(X))
                     If Nomarch <> "" Then
                         IndexRuta += 1
-                        NombreArhico &= vbNewLine & IndexRuta & ". " & Nomarch
+                        NombreArchivo &= vbNewLine & IndexRuta & ". " & Nomarch
                     End If
                 Next
             End If
-            Mi_Cuerpo &= NombreArhico
+            Mi_Cuerpo &= NombreArchivo
             CuerpoEmail = Mi_Cuerpo
             Exit Function
         Catch ex As Exception
